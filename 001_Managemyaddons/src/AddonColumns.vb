@@ -212,14 +212,14 @@ Friend Class AddonColumns
             Return _cachedInfo
          End If
 
-         Dim folderPath As String = AddonModule.WowInstallPath & "Interface\Addons\" & Addon("folder") & "\"
+         Dim folderPath As String = AddonModule.WowInstallPath & "Interface\AddOns\" & Addon("folder") & "\"
          Dim daysSinceLastMod As Long
          Dim lastMod As Date = Nothing
          ' The search is recursive. GetFiles throws if the folder does not exist.
          For Each file As String In System.IO.Directory.GetFiles(folderPath, "*", System.IO.SearchOption.AllDirectories)
             ' Files under a top-level libs\ subfolder are ignored unless the add-on is itself a
             ' library. Because of ToLower, "Libs\" and "LIBS\" are skipped too.
-            If Not file.Substring(folderPath.Length).ToLower.StartsWith("libs\") Or CBool(Addon("islibrary")) Then
+            If Not file.Substring(folderPath.Length).ToLower.StartsWith("libs" & IO.Path.DirectorySeparatorChar) Or CBool(Addon("islibrary")) Then
                Dim lMod As Date = System.IO.File.GetLastWriteTime(file)
                If lMod > lastMod Then lastMod = lMod
             End If

@@ -175,13 +175,13 @@ Module AddonHelper
                     ElseIf lineNumber = 2 Then
                         itemIndex = languageCombo.Items.Add(line)
                         ' Preselects the entry whose file name equals AddonModule.CachedFolder.
-                        If AddonModule.CachedFolder = filePath.Substring(filePath.LastIndexOf("\") + 1) Then
+                        If AddonModule.CachedFolder = IO.Path.GetFileName(filePath) Then
                             languageCombo.SelectedIndex = itemIndex
                         End If
                         languageName = line
                     ElseIf lineNumber = 3 Then
                         languageInfo = New Collection
-                        languageInfo.Add(filePath.Substring(filePath.LastIndexOf("\") + 1), "file")
+                        languageInfo.Add(IO.Path.GetFileName(filePath), "file")
                         languageInfo.Add(line, "author")
                         LanguageFiles.Add(languageInfo, languageName)
                     ElseIf lineNumber = 4 Then

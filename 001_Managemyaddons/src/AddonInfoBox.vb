@@ -111,14 +111,14 @@ Friend Class AddonInfoBox
                             ' List view items are keyed by add-on name. If the name is not in the
                             ' list, the user can reload with True before it is selected. Answering
                             ' No leaves without checking any further entries.
-                            If Not Manage_my_addons.MainForm.AddonListView.Items.ContainsKey(myElement("Link").ToString) Then
+                            If Not Manage_my_addons.MainForm.AddonList.Items.ContainsKey(myElement("Link").ToString) Then
                                 If MsgBox(String.Format(Manage_my_addons.AddonHelper.LocalStrings.Item("main.messages.addonnotavailableinview"), myElement("Link").ToString), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
                                     Manage_my_addons.AddonModule.ReloadAll(True)
                                 Else
                                     Exit Sub
                                 End If
                             End If
-                            With Manage_my_addons.MainForm.AddonListView.Items(myElement("Link").ToString)
+                            With Manage_my_addons.MainForm.AddonList.Items(myElement("Link").ToString)
                                 .Selected = True
                                 .EnsureVisible()
                             End With

@@ -153,8 +153,8 @@ Module AddonModule
         AddonsByFolder = New Dictionary(Of String, SortedList)
         AddonDisplayNames = New Collection
 
-        MainForm.AddonGroupBox.Text = AddonHelper.LocalStrings("main.grpaddon")
-        MainForm.InfoLabel.Text = ""
+        MainForm.InfoGroup.Text = AddonHelper.LocalStrings("main.grpaddon")
+        MainForm.InfoBox.Text = ""
 
         'make the listview ready for population
         InitializeListView()
@@ -172,12 +172,12 @@ Module AddonModule
         Dim key, value, baseKey As String
         Dim interfaceNumber As Object
 
-        With MainForm.AddonListView
+        With MainForm.AddonList
             folders = IO.Directory.GetDirectories(WowInstallPath & "Interface\AddOns")
             For Each entrypoint_folder In folders
-                ' The folder name is the text after the last backslash, for example
+                ' The folder name is the last part of the path, for example
                 ' "...\AddOns\Foo" gives "Foo".
-                folderName = entrypoint_folder.Substring(entrypoint_folder.LastIndexOf("\") + 1)
+                folderName = IO.Path.GetFileName(entrypoint_folder)
 
                 'the toc file is named like its folder: ADDONDIR\ADDONDIR.toc
                 tocPath = entrypoint_folder & "\" & folderName & ".toc"
@@ -452,19 +452,19 @@ Module AddonModule
     ''' </summary>
     Public Sub RefreshAddonList()
         'disable the sorting while populating
-        MainForm.AddonListView.ListViewItemSorter = Nothing
-        MainForm.AddonListView.Items.Clear()
+        MainForm.AddonList.ListViewItemSorter = Nothing
+        MainForm.AddonList.Items.Clear()
 
         ' State filter 0 shows all states. A char selection has no effect then, so the
         ' combobox falls back to all chars.
-        If MainForm.StateFilterComboBox.SelectedIndex = 0 Then
-            MainForm.CharacterComboBox.SelectedIndex = 0
+        If MainForm.CharSelectModeBox.SelectedIndex = 0 Then
+            MainForm.CharSelectBox.SelectedIndex = 0
         End If
 
         'entry 0 = all chars
         Dim charKey As String
-        If MainForm.CharacterComboBox.SelectedIndex <> 0 Then
-            charKey = MainForm.CharacterComboBox.Items(MainForm.CharacterComboBox.SelectedIndex)
+        If MainForm.CharSelectBox.SelectedIndex <> 0 Then
+            charKey = MainForm.CharSelectBox.Items(MainForm.CharSelectBox.SelectedIndex)
         Else
             charKey = AllCharsKey
         End If
@@ -481,7 +481,7 @@ Module AddonModule
             addon = entry.Value
             showItem = True
 
-            If MainForm.StateFilterComboBox.SelectedIndex <> 0 Then
+            If MainForm.CharSelectModeBox.SelectedIndex <> 0 Then
                 'state for all chars, evaluated like the game does
                 enabledAll = False
                 ' The lists are keyed by the lower case addon name, so every lookup uses the
@@ -517,9 +517,9 @@ Module AddonModule
                     allCharsState = defaultEnabled
                 End If
 
-                If allCharsState = True And MainForm.StateFilterComboBox.SelectedIndex = 1 Then
+                If allCharsState = True And MainForm.CharSelectModeBox.SelectedIndex = 1 Then
                     showItem = True
-                ElseIf allCharsState = False And MainForm.StateFilterComboBox.SelectedIndex = 2 Then
+                ElseIf allCharsState = False And MainForm.CharSelectModeBox.SelectedIndex = 2 Then
                     showItem = True
                 Else
                     showItem = False
@@ -527,7 +527,7 @@ Module AddonModule
 
                 ' Both lists exist for every char in the combobox, because a char is added to
                 ' the combobox only after its two lists were created.
-                If MainForm.CharacterComboBox.SelectedIndex <> 0 Then
+                If MainForm.CharSelectBox.SelectedIndex <> 0 Then
                     'state for the selected char, the state for all chars is its default
                     charEnabled = CharacterFilters("enabled." & charKey).ContainsKey(addon.Item("folder").ToString.ToLower)
                     charDisabled = CharacterFilters("disabled." & charKey).ContainsKey(addon.Item("folder").ToString.ToLower)
@@ -545,35 +545,35 @@ Module AddonModule
                         charState = allCharsState
                     End If
 
-                    If charState = True And MainForm.StateFilterComboBox.SelectedIndex = 1 Then
+                    If charState = True And MainForm.CharSelectModeBox.SelectedIndex = 1 Then
                         showItem = True
-                    ElseIf charState = False And MainForm.StateFilterComboBox.SelectedIndex = 2 Then
+                    ElseIf charState = False And MainForm.CharSelectModeBox.SelectedIndex = 2 Then
                         showItem = True
                     Else
                         showItem = False
                     End If
 
                     'show only the addons whose state differs from the all chars state
-                    If MainForm.DifferencesOnlyCheckBox.Checked And allCharsState = charState Then
+                    If MainForm.HideIfGlobalCheck.Checked And allCharsState = charState Then
                         showItem = False
                     End If
                 End If
             End If
 
             If HideLibraries = True Then
-                MainForm.AddonListView.ShowGroups = False
+                MainForm.AddonList.ShowGroups = False
                 If addon.Item("islibrary") = True Then
                     showItem = False
                 End If
             Else
-                MainForm.AddonListView.ShowGroups = True
+                MainForm.AddonList.ShowGroups = True
             End If
 
             If showItem = True Then
                 ' Set the addon first, so the column values below are read for this addon.
                 ColumnData.AddonList = addon
-                cellInfo = ColumnData.Columns(MainForm.AddonListView.Columns(0).Name)
-                Dim listItem As ListViewItem = MainForm.AddonListView.Items.Add(addon.Item("folder"), cellInfo.ToString, 0)
+                cellInfo = ColumnData.Columns(MainForm.AddonList.Columns(0).Name)
+                Dim listItem As ListViewItem = MainForm.AddonList.Items.Add(addon.Item("folder"), cellInfo.ToString, 0)
                 Try
                     reqDepsCount = 0
                     optDepsCount = 0
@@ -639,14 +639,14 @@ Module AddonModule
                     listItem.Tag = cellInfo.GetTag
 
                     If addon.Item("islibrary") Then
-                        listItem.Group = MainForm.AddonListView.Groups("libs")
+                        listItem.Group = MainForm.AddonList.Groups("libs")
                     Else
-                        listItem.Group = MainForm.AddonListView.Groups("addons")
+                        listItem.Group = MainForm.AddonList.Groups("addons")
                     End If
 
                     'all other columns: create subitems and set colors
-                    For colIndex = 1 To MainForm.AddonListView.Columns.Count - 1
-                        columnName = MainForm.AddonListView.Columns(colIndex).Name
+                    For colIndex = 1 To MainForm.AddonList.Columns.Count - 1
+                        columnName = MainForm.AddonList.Columns(colIndex).Name
                         cellInfo = ColumnData.Columns(columnName)
                         listItem.SubItems.Add(cellInfo.ToString)
                         listItem.SubItems(colIndex).Name = columnName
@@ -670,11 +670,11 @@ Module AddonModule
     ''' fills the char combobox. Any error leaves the char filter disabled.
     ''' </summary>
     Public Sub LoadCharacterFilters()
-        MainForm.CharacterComboBox.Items.Clear()
+        MainForm.CharSelectBox.Items.Clear()
         'first entry: all chars
-        MainForm.CharacterComboBox.Items.Add(AddonHelper.LocalStrings("main.charselect.allchars"))
-        MainForm.CharacterComboBox.SelectedIndex = 0
-        MainForm.DifferencesOnlyCheckBox.Enabled = False
+        MainForm.CharSelectBox.Items.Add(AddonHelper.LocalStrings("main.charselect.allchars"))
+        MainForm.CharSelectBox.SelectedIndex = 0
+        MainForm.HideIfGlobalCheck.Enabled = False
 
         CharacterFilters = New Collection
 
@@ -687,7 +687,7 @@ Module AddonModule
 
         Try
             accountFolder = ""
-            AccountSelectForm.AccountComboBox.Items.Clear()
+            AccountSelectForm.AccountCombo.Items.Clear()
 
             ' The account is chosen once and reused while AccountPath points to an existing
             ' folder. ShowCharSelectError clears it, so the next load asks again.
@@ -699,17 +699,17 @@ Module AddonModule
                     'there are several accounts, let the user choose one
                     For Each accountDir As String In IO.Directory.GetDirectories(WowInstallPath & "WTF\Account")
                         ' Strip out rest of path from folder name
-                        AccountSelectForm.AccountComboBox.Items.Add(accountDir.Substring(accountDir.LastIndexOf("\") + 1))
+                        AccountSelectForm.AccountCombo.Items.Add(IO.Path.GetFileName(accountDir))
                     Next
-                    AccountSelectForm.AccountComboBox.SelectedIndex = 0
+                    AccountSelectForm.AccountCombo.SelectedIndex = 0
                     ' Show the dialog
                     If AccountSelectForm.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
                         ShowCharSelectError(AddonHelper.LocalStrings("main.charselect.failed.accsel"))
                         Exit Sub
                     End If
-                    accountFolder = WowInstallPath & "WTF\Account\" & AccountSelectForm.AccountComboBox.SelectedItem.ToString
-                    If AccountSelectForm.RememberAccountCheckBox.Checked = True Then
-                        SaveSetting(My.Application.Info.AssemblyName, "Settings", "UseAccount", AccountSelectForm.AccountComboBox.SelectedItem.ToString)
+                    accountFolder = WowInstallPath & "WTF\Account\" & AccountSelectForm.AccountCombo.SelectedItem.ToString
+                    If AccountSelectForm.UseAccountCheck.Checked = True Then
+                        SaveSetting(My.Application.Info.AssemblyName, "Settings", "UseAccount", AccountSelectForm.AccountCombo.SelectedItem.ToString)
                     End If
                 Else
                     'only one account folder
@@ -751,14 +751,14 @@ Module AddonModule
             'realm folders under the account folder, char folders under the realm folders
             For Each realmDir As String In IO.Directory.GetDirectories(accountFolder)
 
-                realmDir = realmDir.Substring(realmDir.LastIndexOf("\") + 1)
+                realmDir = IO.Path.GetFileName(realmDir)
 
                 ' The SavedVariables folder under the account holds no chars and is skipped.
                 If realmDir.ToLower <> "savedvariables" Then
                     For Each charDir As String In IO.Directory.GetDirectories(accountFolder & "\" & realmDir)
                         If IO.File.Exists(charDir & "\AddOns.txt") Then
                             charPath = charDir
-                            charDir = charDir.Substring(charDir.LastIndexOf("\") + 1)
+                            charDir = IO.Path.GetFileName(charDir)
                             ' The text "Name @ Realm" is both the combobox entry and the
                             ' suffix of the filter keys. RefreshAddonList reads the combobox
                             ' text back as that key, so the two must stay identical.
@@ -786,7 +786,7 @@ Module AddonModule
                             ' A char whose AddOns.txt has no enabled or disabled line keeps
                             ' its lists but gets no combobox entry.
                             If enabledCount > 0 Or disabledCount > 0 Then
-                                MainForm.CharacterComboBox.Items.Add(charDir)
+                                MainForm.CharSelectBox.Items.Add(charDir)
                             End If
                         End If
                     Next
@@ -804,7 +804,7 @@ Module AddonModule
             Exit Sub
         End If
 
-        MainForm.CharacterFilterGroupBox.Enabled = True
+        MainForm.CharSelectGroup.Enabled = True
 
     End Sub
 
@@ -812,7 +812,7 @@ Module AddonModule
         ' Clearing the path makes the next load choose the account again.
         AccountPath = ""
         MsgBox(AddonHelper.LocalStrings("main.charselect.failed") & " " & reason, MsgBoxStyle.Information)
-        MainForm.CharacterFilterGroupBox.Enabled = False
+        MainForm.CharSelectGroup.Enabled = False
     End Sub
 
     ''' <summary>
@@ -835,7 +835,7 @@ Module AddonModule
     ''' </summary>
     Public Sub RefreshListView(Optional ByVal columnIndex As Integer = -1, Optional ByVal keepOrder As Boolean = False)
         'run in module for readability
-        MainForm.AddonListView.SortByColumn(columnIndex, keepOrder)
+        MainForm.AddonList.SortByColumn(columnIndex, keepOrder)
     End Sub
 
     'guards against the reload question being shown twice in a row
@@ -863,7 +863,7 @@ Module AddonModule
         Store.RegisterPluginColumns()
         Layout = New ColumnManager()
 
-        With MainForm.AddonListView
+        With MainForm.AddonList
             .Clear()
 
             'create the column headers again
@@ -878,7 +878,7 @@ Module AddonModule
                     columnInfo = ColumnData.Columns.Item(columnName)
                     .Columns.Add(columnName, columnInfo.ColumnCaption, setting.Width).Tag = columnInfo.UseTag
                     If columnInfo.UseOnClickAction Then
-                        .ClickableCells.AddColumn(columnName)
+                        .ClickableCells.AddNamedCell(columnName)
                     End If
                 End If
             Next

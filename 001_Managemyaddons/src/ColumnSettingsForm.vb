@@ -34,17 +34,17 @@ Friend Class ColumnSettingsForm
                 id = AddonModule.Layout.ColumnOrder.Item(i)
                 ' This lookup runs before the AddonsData check, so every id in ColumnOrder must
                 ' also be a key of Columns.
-                col = AddonModule.Layout.Columns(CStr(id))
-                If AddonModule.ColumnData.AddonsData.ContainsKey(CStr(id)) Then
-                    info = AddonModule.ColumnData.AddonsData.Item(CStr(id))
+                col = AddonModule.Layout.ColumnMap(CStr(id))
+                If AddonModule.ColumnData.Columns.ContainsKey(CStr(id)) Then
+                    info = AddonModule.ColumnData.Columns.Item(CStr(id))
                     .Items.Add(info.DisplayName, col.Activated)
                 End If
             Next
         End With
 
         ' Add-ons not yet in the layout are appended after the ordered ones, unchecked.
-        For Each pair As KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In AddonModule.ColumnData.AddonsData
-            If (Not AddonModule.Layout.Columns.ContainsKey(pair.Key)) Then
+        For Each pair As KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In AddonModule.ColumnData.Columns
+            If (Not AddonModule.Layout.ColumnMap.ContainsKey(pair.Key)) Then
                 ColumnList.Items.Add(pair.Value.DisplayName)
             End If
         Next
@@ -69,15 +69,15 @@ Friend Class ColumnSettingsForm
             MsgBox(AddonHelper.LocalStrings("columnsettings.messages.nonchecked"), MsgBoxStyle.Critical)
             Return
         End If
-        AddonModule.Layout.StartEdit()
+        AddonModule.Layout.ClearColumns()
         With ColumnList
             For i As Integer = 0 To .Items.Count - 1
                 ' Entries are written in their on-screen order, between StartEdit and EndEdit.
                 ' Each display name is mapped back to its id.
-                AddonModule.Layout.SetColumnDefinition(GetColumnID(.Items.Item(i).ToString), .GetItemChecked(i))
+                AddonModule.Layout.AddColumnWithActivation(GetColumnID(.Items.Item(i).ToString), .GetItemChecked(i))
             Next
         End With
-        AddonModule.Layout.EndEdit()
+        AddonModule.Layout.SaveColumnSettings()
         SetAcceptEnabled(False)
         AddonModule.LoadAddons()
     End Sub
@@ -87,7 +87,7 @@ Friend Class ColumnSettingsForm
     ''' with no match throws.
     ''' </summary>
     Private Function GetColumnID(ByVal column As String) As String
-        For Each pair As KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In AddonModule.ColumnData.AddonsData
+        For Each pair As KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In AddonModule.ColumnData.Columns
             If (column = pair.Value.DisplayName) Then
                 Return pair.Key
             End If
@@ -122,7 +122,7 @@ Friend Class ColumnSettingsForm
             MoveDownButton.Enabled = True
         End If
         ' Zeige info:
-        Me.InfoText.Text = AddonModule.ColumnData.AddonsData(GetColumnID(ColumnList.SelectedItem.ToString)).Description
+        Me.InfoText.Text = AddonModule.ColumnData.Columns(GetColumnID(ColumnList.SelectedItem.ToString)).Description
     End Sub
     Private Sub SetAcceptEnabled(ByVal enabled As Boolean)
         btnAcceptEnabled = enabled

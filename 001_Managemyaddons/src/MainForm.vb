@@ -106,6 +106,7 @@ Partial Class MainForm
         Me.ContextMenu.Items.Add(LocalStrings.Item("main.mnurefresh"))
         Me.ContextMenu.Items.Add(LocalStrings.Item("main.mnuexportlist"))
         Me.ContextMenu.Items.Add(LocalStrings.Item("main.mnusetcolumns"))
+        Me.ContextMenu.Items.Add(LocalStrings.Item("main.mnusavedvars"))
         Me.ContextMenu.Items.Add(LocalStrings.Item("main.mnuplugins"))
         AboutButton.Text = LocalStrings.Item("main.btnabout")
         SettingsButton.Text = LocalStrings.Item("main.btnsettings")
@@ -113,7 +114,7 @@ Partial Class MainForm
         ' Load addons & continue
         LocateWowFolder(FolderBrowser)
         ' The watcher path is only known after the game folder is located.
-        Me.AddonWatcher.Path = WowInstallPath & "Interface\Addons"
+        Me.AddonWatcher.Path = WowInstallPath & "Interface\AddOns"
         Me.AddonWatcher.EnableRaisingEvents = True
         CurrentValue = GetSetting(My.Application.Info.AssemblyName, "Settings", "Interface", CurrentValue)
         ' A stored interface value below DefaultValue is raised to DefaultValue.
@@ -133,8 +134,8 @@ Partial Class MainForm
     Private Sub AddonList_CellMouseDown(ByVal cell As CellListView.CellInfo2, ByVal isClickable As Boolean) Handles AddonList.CellMouseDown
         If isClickable = True Then
             ' The selected add-on is set before the column's click action runs.
-            ColumnData.SelectedAddon = AddonsByFolder(cell.Row.Name)
-            Dim info As MAVPluginBase.clsAddonInfoBase = ColumnData.AddonInfos(cell.ColumnName)
+            ColumnData.AddonList = AddonsByFolder(cell.Row.Name)
+            Dim info As MAVPluginBase.clsAddonInfoBase = ColumnData.Columns(cell.ColumnName)
             info.DoOnclickAction()
         Else
             cell.Row.Selected = True
@@ -167,7 +168,7 @@ Partial Class MainForm
     End Sub
     Private Sub AddonList_ColumnWidthChanged(ByVal sender As System.Object, ByVal e As ColumnWidthChangedEventArgs) Handles AddonList.ColumnWidthChanged
         ' The width is stored under the column name so the layout keeps it.
-        AddonModule.Layout.Columns(AddonList.Columns.Item(e.ColumnIndex).Name).Width = AddonList.Columns.Item(e.ColumnIndex).Width
+        AddonModule.Layout.ColumnMap(AddonList.Columns.Item(e.ColumnIndex).Name).Width = AddonList.Columns.Item(e.ColumnIndex).Width
     End Sub
 
     Private Sub AddonList_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles AddonList.MouseDown
@@ -217,7 +218,7 @@ Partial Class MainForm
         ElseIf e.ClickedItem.Text = LocalStrings.Item("main.mnuexportlist") Then
             ExportForm.ShowDialog()
         ElseIf e.ClickedItem.Text = LocalStrings.Item("main.mnusetcolumns") Then
-            ColumnsForm.ShowDialog()
+            ColumnSettingsForm.ShowDialog()
         ElseIf e.ClickedItem.Text = LocalStrings.Item("main.mnusavedvars") Then
             SavedVarsForm.ShowDialog()
         ElseIf e.ClickedItem.Text = LocalStrings.Item("main.mnuplugins") Then

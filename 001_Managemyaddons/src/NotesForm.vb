@@ -12,7 +12,7 @@ Friend Class NotesForm
         SaveSetting(My.Application.Info.AssemblyName, "Notes", SettingPrefix + ".URL2", UrlBox2.Text)
         SaveSetting(My.Application.Info.AssemblyName, "Notes", SettingPrefix + ".URL3", UrlBox3.Text)
         ' OkButton has DialogResult OK, so the form closes after this handler returns.
-        My.Forms.MainForm.RefreshList(My.Forms.MainForm, EventArgs.Empty)
+        My.Forms.MainForm.OnAddonSelectionChanged(My.Forms.MainForm, EventArgs.Empty)
     End Sub
 
     Private Sub DeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
@@ -24,7 +24,7 @@ Friend Class NotesForm
             DeleteSetting(My.Application.Info.AssemblyName, "Notes", SettingPrefix + ".URL3")
         End If
         ' This runs whether or not deletion was confirmed, and the form closes either way.
-        My.Forms.MainForm.RefreshList(My.Forms.MainForm, EventArgs.Empty)
+        My.Forms.MainForm.OnAddonSelectionChanged(My.Forms.MainForm, EventArgs.Empty)
         Close()
     End Sub
 

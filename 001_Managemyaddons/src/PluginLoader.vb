@@ -123,8 +123,8 @@ Friend Class PluginLoader
             ' first keeps it.
             If probe.Loaded Then
                 For Each kvp As Generic.KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In probe.ColumnInfos
-                    If AddonModule.ColumnData.Infos.ContainsKey(kvp.Key) = False Then
-                        AddonModule.ColumnData.Infos.Add(kvp.Key, kvp.Value)
+                    If AddonModule.ColumnData.Columns.ContainsKey(kvp.Key) = False Then
+                        AddonModule.ColumnData.Columns.Add(kvp.Key, kvp.Value)
                     End If
                 Next
             End If

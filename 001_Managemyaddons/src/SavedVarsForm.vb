@@ -26,7 +26,7 @@ Friend Class SavedVarsForm
         Dim char1 As String
 
         For Each dir In dirs
-            dir = dir.Substring(dir.LastIndexOf("\") + 1)
+            dir = IO.Path.GetFileName(dir)
             ' The account-wide SavedVariables folder, matched in any letter case, holds no
             ' character folders and is skipped.
             If dir.ToLower <> "savedvariables" Then
@@ -34,7 +34,7 @@ Friend Class SavedVarsForm
 
                 For Each char1 In chars
                     If IO.File.Exists(char1 & "\AddOns.txt") Then
-                        char1 = char1.Substring(char1.LastIndexOf("\") + 1)
+                        char1 = IO.Path.GetFileName(char1)
                         ' This label must stay in the same format as the one built in findVars so
                         ' the two lists name each character alike.
                         char1 = char1 & " @ " & dir
@@ -62,7 +62,7 @@ Friend Class SavedVarsForm
         Dim src As String
 
         For Each dir In dirs
-            dir = dir.Substring(dir.LastIndexOf("\") + 1)
+            dir = IO.Path.GetFileName(dir)
 
             If dir.ToLower = "savedvariables" Then
                 showSavedVars(AddonModule.AccountPath & "\" & dir, AddonHelper.LocalStrings("savedvars.globalsavedvars"))
@@ -74,7 +74,7 @@ Friend Class SavedVarsForm
                     ' Keeps the full path, because char1 is overwritten with the display label.
                     src = char1
                     If IO.Directory.Exists(src & "\SavedVariables") Then
-                        char1 = char1.Substring(char1.LastIndexOf("\") + 1)
+                        char1 = IO.Path.GetFileName(char1)
                         char1 = char1 & " @ " & dir
                         showSavedVars(src & "\SavedVariables", char1)
                     End If
@@ -95,7 +95,7 @@ Friend Class SavedVarsForm
         Dim file As String
 
         For Each file In files
-            file = file.Substring(file.LastIndexOf("\") + 1)
+            file = IO.Path.GetFileName(file)
             SavedVarsList.Items.Add(file & vbTab & char1)
         Next
 

@@ -1,0 +1,1 @@
+OldBarsLayout = { ["Rows"] = 2 }

@@ -1,0 +1,1 @@
+RockModDB = { ["Scale"] = 1 }

@@ -1,0 +1,1 @@
+AtlasOptions = { ["AutoSelect"] = true }
