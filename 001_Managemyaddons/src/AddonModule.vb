@@ -289,25 +289,24 @@ Module AddonModule
                                             otherInfos.Add(key, value)
                                         End If
 
-                                        'check which libraries are embedded
-                                        If key.ToLower = "x-embeds" Then
-                                            checkText = ", " & value.ToLower & ", "
-                                            If checkText.Contains(", ace2, ") Then
-                                                flag_is_ace2 = True
-                                            End If
-                                            If checkText.Contains(", ace3, ") Then
-                                                flag_is_ace3 = True
-                                            End If
-                                            If checkText.Contains(", librock") Then
-                                                flag_is_rock = True
-                                            End If
-                                        End If
-
                                         If key.ToLower = "x-category" And value.Trim.ToLower = "library" Then
                                             namelist_islibrary = True
                                         End If
                                     End If
                             End Select
+                            'check which libraries are embedded
+                            If key.ToLower = "x-embeds" Then
+                                checkText = ", " & value.ToLower & ", "
+                                If checkText.Contains(", ace2, ") Then
+                                    flag_is_ace2 = True
+                                End If
+                                If checkText.Contains(", ace3, ") Then
+                                    flag_is_ace3 = True
+                                End If
+                                If checkText.Contains(", librock") Then
+                                    flag_is_rock = True
+                                End If
+                            End If
 
                         ElseIf line.Trim.ToLower.StartsWith("libs\aceoo-2") Or line.Trim.ToLower.StartsWith("libs\aceaddon-2") Then
                             flag_is_ace2 = True

@@ -139,7 +139,7 @@ Friend Class ColumnSettingsForm
 
             ' Move one line:
             .Items.Insert(selIndex - 1, .SelectedItem)
-            .Items.RemoveAt(.SelectedIndex)
+            .Items.RemoveAt(selIndex + 1)
 
             ' Set the state again:
             .SelectedIndex = selIndex - 1
@@ -161,7 +161,7 @@ Friend Class ColumnSettingsForm
 
             ' Move one line:
             .Items.Insert(selIndex + 2, .SelectedItem)
-            .Items.RemoveAt(.SelectedIndex)
+            .Items.RemoveAt(selIndex)
 
             ' Set the state again:
             .SelectedIndex = selIndex + 1

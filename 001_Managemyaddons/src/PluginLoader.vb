@@ -45,9 +45,9 @@ Friend Class PluginLoader
                     SaveSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "Status", "0")
                 Case "1", "True", "0", "False", "-1"
                     ' A file time that differs from the stored LastMod forces a new test. An
-                    ' unreadable LastMod does not.
+                    ' unreadable LastMod does not. Both are compared as stored, to the second.
                     If DateTime.TryParse(GetSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "LastMod", ""), datLastwrite) Then
-                        If DateTime.Compare(datLastwrite, fiPluginFile.LastWriteTime) <> 0 Then
+                        If datLastwrite.ToString <> fiPluginFile.LastWriteTime.ToString Then
                             blnDoquerty = True
                         End If
                     End If
