@@ -100,6 +100,8 @@ Friend Module Ui
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         ready.WaitOne()
+        ' The message loop ends with the run, rather than being aborted.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() host.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
         host.Invoke(New MethodInvoker(Sub()
                                           AppName = Manage_my_addons.My.MyProject.Application.Info.AssemblyName
                                           GameFolder = CopyFolder(Path.Combine(ProgramFolder, "..", "stubs", "SampleGame"))
