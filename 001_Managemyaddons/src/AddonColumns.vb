@@ -219,7 +219,7 @@ Friend Class AddonColumns
          For Each file As String In System.IO.Directory.GetFiles(folderPath, "*", System.IO.SearchOption.AllDirectories)
             ' Files under a top-level libs\ subfolder are ignored unless the add-on is itself a
             ' library. Because of ToLower, "Libs\" and "LIBS\" are skipped too.
-            If Not file.Substring(folderPath.Length).ToLower.StartsWith("libs" & IO.Path.DirectorySeparatorChar) Or CBool(Addon("islibrary")) Then
+            If Not file.Substring(folderPath.Length).ToLower.TrimStart(IO.Path.DirectorySeparatorChar).StartsWith("libs" & IO.Path.DirectorySeparatorChar) Or CBool(Addon("islibrary")) Then
                Dim lMod As Date = System.IO.File.GetLastWriteTime(file)
                If lMod > lastMod Then lastMod = lMod
             End If

@@ -97,6 +97,10 @@ Public Class JobTests
         For Each file As String In Directory.GetFiles(Path.Combine(Ui.GameFolder, "Interface", "AddOns", "Chronos"))
             IO.File.SetLastWriteTime(file, older)
         Next
+        ' Files under libs\ do not count for an add-on that is not a library.
+        For Each file As String In Directory.GetFiles(Path.Combine(Ui.GameFolder, "Interface", "AddOns", "RockMod"))
+            IO.File.SetLastWriteTime(file, old)
+        Next
         Ui.Run(Sub()
                    AddonModule.ReloadAll(False)
                    Ui.ShowColumns("AddonName", "Folder", "LastMod")
@@ -108,6 +112,7 @@ Public Class JobTests
                    Assert.Equal("Sea", Ui.Main.AddonList.Items(0).Name)
                    Assert.Equal("3 months", Ui.Cell("Atlas", "LastMod").Text)
                    Assert.Equal(100L, Ui.Cell("Atlas", "LastMod").Tag)
+                   Assert.Equal("3 months", Ui.Cell("RockMod", "LastMod").Text)
                    AddonModule.RefreshListView(2)
                    Dim names As List(Of String) = Ui.Listed()
                    Assert.True(names.IndexOf("Chronos") < names.IndexOf("Atlas"))
