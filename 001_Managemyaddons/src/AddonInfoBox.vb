@@ -251,23 +251,27 @@ Friend Class AddonInfoBox
         ElseIf text = "" Then
             text = defaultText
         End If
-        ' The family and size come from the current selection, so inserted text keeps the box's
-        ' font and only the style changes.
-        myFont = Me.SelectionFont
+        ' The family and size come from the box's font, so inserted text keeps it and only the
+        ' style changes.
+        myFont = Me.Font
         If IsNothing(textColor) Then
             textColor = Me.ForeColor
         End If
         ' With the caret at the end and no selection, assigning SelectedText appends rather than
         ' replaces.
-        Me.SelectionStart = Me.TextLength
-        Me.SelectionAlignment = alignment
-        Me.SelectionColor = textColor
-        Me.SelectionFont = New Font(myFont.FontFamily, myFont.Size, style)
+        Dim myBegin As Integer = Me.TextLength
+        Me.SelectionStart = myBegin
         If newLine Then
             text = text & ControlChars.CrLf
         End If
         ' Color codes are stripped after the line break is added, so the break is always kept.
         Me.SelectedText = Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonHelper.DecodeAccents(text))
+        ' The inserted text is selected and then formatted, as Mono's RichTextBox formats only a
+        ' selected range.
+        Me.Select(myBegin, Me.TextLength - myBegin)
+        Me.SelectionAlignment = alignment
+        Me.SelectionColor = textColor
+        Me.SelectionFont = New Font(myFont.FontFamily, myFont.Size, style)
         Me.SelectionStart = Me.TextLength
         ' Resets color and style at the end so later text does not inherit link formatting.
         Me.SelectionColor = Me.ForeColor

@@ -36,9 +36,10 @@ Partial Class MainForm
     ' Runs when the Window is loaded
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim i As Integer
-        ' Restore window size and position
-        Me.Width = GetSetting(My.Application.Info.AssemblyName, "Settings", "Form.Width", Me.MinimumSize.Width)
-        Me.Height = GetSetting(My.Application.Info.AssemblyName, "Settings", "Form.Height", Me.MinimumSize.Height)
+        ' Restore window size and position. The first start keeps the designed size: at the
+        ' minimum size the list and info panels' minimum widths do not both fit.
+        Me.Width = GetSetting(My.Application.Info.AssemblyName, "Settings", "Form.Width", Me.Width)
+        Me.Height = GetSetting(My.Application.Info.AssemblyName, "Settings", "Form.Height", Me.Height)
         Me.WindowState = CShort(GetSetting(My.Application.Info.AssemblyName, "Settings", "Form.State", FormWindowState.Normal))
         ' The default splitter leaves 235 pixels for the right panel; with a 1014 wide split that
         ' is 779.

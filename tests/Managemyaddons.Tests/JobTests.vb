@@ -172,35 +172,73 @@ Public Class JobTests
                    Assert.DoesNotContain("/ MissingLib", links)
                    Assert.Contains("x-aceforum 2715", links)
                    Assert.Contains("/notes Add notes", links)
+                   Ui.ClickLink("LibCore")
+                   Assert.True(Ui.Main.AddonList.Items("LibCore").Selected)
+                   Assert.Equal("LibCore", Ui.Main.InfoGroup.Text)
                End Sub)
     End Sub
 
     <Fact>
     Public Sub NotesAreStoredShownAndDeleted()
+        Assert.Equal(1, Ui.Answering("OK", Sub()
+                                               AddonModule.ReloadAll(False)
+                                               Ui.Main.AddonList.Items("Chronos").Selected = True
+                                               Ui.ClickLink("Add notes")
+                                               Assert.Equal("Keep it", GetSetting(Ui.AppName, "Notes", "Chronos.Notes"))
+                                               Assert.Contains("URL 2: example.org/chronos", Ui.Main.InfoBox.Text)
+                                               Assert.Contains("Notes: Keep it", Ui.Main.InfoBox.Text)
+                                               Assert.DoesNotContain("Add notes", Ui.Main.InfoBox.Text)
+                                           End Sub,
+                                     Sub(dialog)
+                                         With CType(dialog, NotesForm)
+                                             .NotesBox.Text = "Keep it"
+                                             .UrlBox2.Text = "example.org/chronos"
+                                         End With
+                                     End Sub))
         Assert.Equal(1, Ui.Answering("Yes", Sub()
-                                                 AddonModule.ReloadAll(False)
-                                                 Ui.Main.AddonList.Items("Chronos").Selected = True
-                                                 With Ui.Forms.NotesForm
-                                                     .SettingPrefix = "Chronos"
-                                                     .Show()
-                                                     .NotesBox.Text = "Keep it"
-                                                     .UrlBox2.Text = "example.org/chronos"
-                                                     .OkButton.PerformClick()
-                                                 End With
-                                                 Assert.Equal("Keep it", GetSetting(Ui.AppName, "Notes", "Chronos.Notes"))
-                                                 Assert.Contains("URL 2: example.org/chronos", Ui.Main.InfoBox.Text)
-                                                 Assert.Contains("Notes: Keep it", Ui.Main.InfoBox.Text)
-                                                 Assert.DoesNotContain("Add notes", Ui.Main.InfoBox.Text)
+                                                Ui.Main.AddonList.Items("Chronos").Selected = True
+                                                Ui.ClickLink("edit")
+                                                Assert.Equal("", GetSetting(Ui.AppName, "Notes", "Chronos.URL2"))
+                                                Assert.DoesNotContain("Keep it", Ui.Main.InfoBox.Text)
+                                                Assert.Contains("Add notes", Ui.Main.InfoBox.Text)
+                                            End Sub,
+                                     Sub(dialog)
+                                         If TypeOf dialog Is NotesForm Then CType(dialog, NotesForm).DeleteButton.PerformClick()
+                                     End Sub))
+    End Sub
 
-                                                 With Ui.Forms.NotesForm
-                                                     .SettingPrefix = "Chronos"
-                                                     .Show()
-                                                     .DeleteButton.PerformClick()
-                                                 End With
-                                                 Assert.Equal("", GetSetting(Ui.AppName, "Notes", "Chronos.URL2"))
-                                                 Assert.DoesNotContain("Keep it", Ui.Main.InfoBox.Text)
-                                                 Assert.Contains("Add notes", Ui.Main.InfoBox.Text)
-                                             End Sub))
+    <Fact>
+    Public Sub AddonIsMovedThroughItsLink()
+        Dim target As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Try
+            Assert.Equal(1, Ui.Answering("OK", Sub()
+                                                   AddonModule.ReloadAll(False)
+                                                   Ui.Main.AddonList.Items("Sea").Selected = True
+                                                   Ui.Main.FolderBrowser.SelectedPath = target
+                                                   Ui.ClickLink("Move add-on")
+                                                   Assert.DoesNotContain("Sea", Ui.Listed())
+                                               End Sub))
+            Assert.True(File.Exists(Path.Combine(target, "Sea", "Sea.toc")))
+        Finally
+            If Directory.Exists(Path.Combine(target, "Sea")) Then Directory.Move(Path.Combine(target, "Sea"), Path.Combine(Ui.GameFolder, "Interface", "AddOns", "Sea"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AddonIsDeletedThroughItsLink()
+        Dim folder As String = Path.Combine(Ui.GameFolder, "Interface", "AddOns", "Sea")
+        Try
+            ' Mono deletes without the shell's question, which Windows asks.
+            Ui.Answering("Yes", Sub()
+                                    AddonModule.ReloadAll(False)
+                                    Ui.Main.AddonList.Items("Sea").Selected = True
+                                    Ui.ClickLink("Delete add-on")
+                                    Assert.DoesNotContain("Sea", Ui.Listed())
+                                End Sub)
+            Assert.False(Directory.Exists(folder))
+        Finally
+            If Not Directory.Exists(folder) Then FileIO.FileSystem.CopyDirectory(Path.Combine(Ui.ProgramFolder, "..", "stubs", "SampleGame", "Interface", "AddOns", "Sea"), folder)
+        End Try
     End Sub
 
     <Fact>

@@ -11,6 +11,8 @@ Friend Module Ui
     Friend GameFolder As String
     Friend ProgramFolder As String = Path.GetDirectoryName(GetType(Ui).Assembly.Location) & Path.DirectorySeparatorChar
     Private dialogsAnswered As Integer
+    Private dialogFill As Action(Of Form)
+    Private ReadOnly dialogsSeen As New List(Of Form)
 
     Friend ReadOnly Property Forms() As Manage_my_addons.My.MyProject.MyForms
         Get
@@ -53,16 +55,18 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' Runs work on the program's thread and clicks the button captioned answer on each message
-    ''' box it shows; returns how many were answered.
+    ''' Runs work on the program's thread and, on each dialog it shows, runs fill, then clicks the
+    ''' button captioned answer; returns how many were answered.
     ''' </summary>
-    Friend Function Answering(ByVal answer As String, ByVal work As Action) As Integer
+    Friend Function Answering(ByVal answer As String, ByVal work As Action, Optional ByVal fill As Action(Of Form) = Nothing) As Integer
         Dim count As Integer
         Run(Sub()
                 Dim clicker As New Windows.Forms.Timer With {.Interval = 300}
                 AddHandler clicker.Tick, AddressOf ClickAnswer
                 clicker.Tag = answer
                 dialogsAnswered = 0
+                dialogsSeen.Clear()
+                dialogFill = fill
                 clicker.Start()
                 Try
                     work()
@@ -75,15 +79,23 @@ Friend Module Ui
     End Function
 
     Private Sub ClickAnswer(ByVal sender As Object, ByVal e As EventArgs)
+        Dim answer As String = CStr(CType(sender, Windows.Forms.Timer).Tag)
         For Each box As Form In Application.OpenForms
-            If box.Modal AndAlso box.GetType.Name.Contains("MessageBox") Then
-                For Each button As Control In box.Controls
-                    If TypeOf button Is Button AndAlso button.Text.Replace("&", "") = CStr(CType(sender, Windows.Forms.Timer).Tag) Then
-                        dialogsAnswered += 1
-                        CType(button, Button).PerformClick()
-                        Return
-                    End If
-                Next
+            If box.Modal AndAlso Not dialogsSeen.Contains(box) Then
+                dialogsSeen.Add(box)
+                ' Answered after the tick: Mono's timer does not tick while its handler runs, so a
+                ' dialog that the answer opens would wait.
+                box.BeginInvoke(New MethodInvoker(Sub()
+                                                      If dialogFill IsNot Nothing Then dialogFill(box)
+                                                      For Each button As Control In box.Controls
+                                                          If TypeOf button Is Button AndAlso button.Text.Replace("&", "") = answer Then
+                                                              dialogsAnswered += 1
+                                                              CType(button, Button).PerformClick()
+                                                              Exit For
+                                                          End If
+                                                      Next
+                                                  End Sub))
+                Return
             End If
         Next
     End Sub
@@ -108,11 +120,18 @@ Friend Module Ui
                                           AddonModule.AppDirectory = ProgramFolder
                                           SaveSetting(AppName, "Settings", "Language", "English.lng")
                                           SaveSetting(AppName, "Settings", "WowPath", GameFolder)
-                                          ' The window as a user left it; at its minimum size the info box has no width.
-                                          SaveSetting(AppName, "Settings", "Form.Width", "1250")
-                                          SaveSetting(AppName, "Settings", "Form.Height", "700")
                                           Main.Show()
                                       End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the first link in the info box that reads text, as a user does: a mouse press on it.
+    ''' </summary>
+    Friend Sub ClickLink(ByVal text As String)
+        Dim box As AddonInfoBox = Main.InfoBox
+        Dim place As Point = box.GetPositionFromCharIndex(box.Text.IndexOf(text) + 1)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(
+            box, New Object() {New MouseEventArgs(MouseButtons.Left, 1, place.X + 1, place.Y + 1, 0)})
     End Sub
 
     Friend Function CopyFolder(ByVal source As String) As String
