@@ -242,6 +242,29 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ChangedAddonFolderAsksOnceToReload()
+        Dim folder As String = Path.Combine(Ui.GameFolder, "Interface", "AddOns", "NewOne")
+        Try
+            Assert.Equal(1, Ui.Answering("Yes", Sub()
+                                                    AddonModule.ReloadAll(False)
+                                                    Ui.Main.AddonWatcher.EnableRaisingEvents = True
+                                                    Directory.CreateDirectory(folder)
+                                                    File.WriteAllText(Path.Combine(folder, "NewOne.toc"), "## Interface: 20300" & vbLf & "## Title: New One")
+                                                    ' Long enough for the watcher to report all it saw.
+                                                    Dim waited As Stopwatch = Stopwatch.StartNew
+                                                    Do While waited.Elapsed.TotalSeconds < 5
+                                                        Application.DoEvents()
+                                                        Threading.Thread.Sleep(50)
+                                                    Loop
+                                                    Ui.Main.AddonWatcher.EnableRaisingEvents = False
+                                                    Assert.Contains("NewOne", Ui.Listed())
+                                                End Sub))
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ColumnSettingsStoreOrderAndActivation()
         Ui.Run(Sub()
                    DeleteSetting(Ui.AppName, "Columns")

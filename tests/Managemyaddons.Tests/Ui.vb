@@ -121,6 +121,8 @@ Friend Module Ui
                                           SaveSetting(AppName, "Settings", "Language", "English.lng")
                                           SaveSetting(AppName, "Settings", "WowPath", GameFolder)
                                           Main.Show()
+                                          ' The tests change the game folder themselves; the watcher's own test turns it on.
+                                          Main.AddonWatcher.EnableRaisingEvents = False
                                       End Sub))
     End Sub
 
