@@ -37,11 +37,11 @@ Module AddonHelper
         JoinCollection = ""
         Dim item As String
         For Each item In items
-            JoinCollection = JoinCollection & item & ", "
+            JoinCollection = JoinCollection & item & separator
         Next
-        ' Drops the ", " added after the last item. An empty collection returns "". Every item
-        ' must be a String, or the loop cast fails.
-        If JoinCollection <> "" Then JoinCollection = JoinCollection.Substring(0, JoinCollection.Length - 2)
+        ' Drops the separator added after the last item. An empty collection returns "". Every
+        ' item must be a String, or the loop cast fails.
+        If JoinCollection <> "" Then JoinCollection = JoinCollection.Substring(0, JoinCollection.Length - separator.Length)
     End Function
 
     ''' <summary>

@@ -222,8 +222,11 @@ Module AddonModule
                                     'a localized value read before keeps its priority
                                     If addonInfo.ContainsKey(key.ToLower) And Not addonInfo.ContainsKey("localized" & key.ToLower) Then
                                         addonInfo.Item(key.ToLower) = AddonHelper.DecodeAccents(value)
-                                    Else
+                                    ElseIf Not addonInfo.ContainsKey(key.ToLower) Then
                                         addonInfo.Add(key.ToLower, AddonHelper.DecodeAccents(value))
+                                    ElseIf addonInfo.Item(key.ToLower) <> AddonHelper.DecodeAccents(value) AndAlso Not addonInfo.ContainsKey("orig" & key.ToLower) Then
+                                        'save the DEFAULT (orig) value, as when it comes before the localized one
+                                        addonInfo.Add("orig" & key.ToLower, AddonHelper.DecodeAccents(value))
                                     End If
                                 ' Only titles and notes for the locale named by
                                 ' LocalStrings("locale") are taken here. Other locales fall to

@@ -112,7 +112,7 @@ Partial Friend Class CellListView
             AddKey(column.ToString, row.ToString)
         End Sub
         Public Sub AddRow(ByVal index As Integer)
-            AddKey(index.ToString, "-1")
+            AddKey("-1", index.ToString)
         End Sub
         Public Sub AddNamedCell(ByVal name As String)
             AddKey(name, "-1")
@@ -132,10 +132,11 @@ Partial Friend Class CellListView
             Dim key As String = MakeKey(columnKey, rowKey)
             Dim found As Boolean = keys.Contains(key)
 
-            ' A key whose second part is "-1" matches every row for that column key.
+            ' A key whose second part is "-1" matches every row for that column key, and one
+            ' whose first part is "-1" every column of that row.
             If Not found Then
                 key = MakeKey(columnKey, "-1")
-                found = keys.Contains(key)
+                found = keys.Contains(key) Or keys.Contains(MakeKey("-1", rowKey))
             End If
             Return found
         End Function
@@ -154,7 +155,7 @@ Partial Friend Class CellListView
             Return RemoveKey(column.ToString, row.ToString)
         End Function
         Public Function RemoveRow(ByVal index As Integer) As Boolean
-            Return RemoveKey(index.ToString, "-1")
+            Return RemoveKey("-1", index.ToString)
         End Function
         Public Function RemoveNamedCell(ByVal name As String) As Boolean
             Return RemoveKey(name, "-1")
@@ -408,12 +409,11 @@ Partial Friend Class CellListView
             item.GetSubItemAt(e.X, e.Y)
 
             If Not IsNothing(subItem) Then
-                ' IndexOfKey looks up by Name, so a row or subitem with no Name, or with a Name
-                ' not found, gives index -1. Duplicate names give the first match. The mouse
-                ' events need both indexes to be 0 or more.
-                info.ColumnIndex = item.SubItems.IndexOfKey(subItem.Name)
+                ' The indexes are the row's and the subitem's own positions, so rows and
+                ' subitems with no Name or with the same Name are found too.
+                info.ColumnIndex = item.SubItems.IndexOf(subItem)
                 info.ColumnName = subItem.Name
-                info.RowIndex = Me.Items.IndexOfKey(item.Name)
+                info.RowIndex = item.Index
                 info.RowName = item.Name
                 info.Row = item
                 info.SubItem = subItem

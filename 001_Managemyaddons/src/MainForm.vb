@@ -9,14 +9,17 @@ Partial Class MainForm
     ''' Save the position/size of the window
     ''' </summary>
     Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Size is saved only in the normal state, so closing while maximized keeps the last normal
-        ' size for the next start.
-        If Me.WindowState <> FormWindowState.Maximized Then
+        ' Size is saved only in the normal state, so closing while maximized or minimized keeps the
+        ' last normal size for the next start.
+        If Me.WindowState = FormWindowState.Normal Then
             SaveSetting(My.Application.Info.AssemblyName, "Settings", "Form.Width", Me.Width)
             SaveSetting(My.Application.Info.AssemblyName, "Settings", "Form.Height", Me.Height)
         End If
         ' The state is stored as its integer value and cast back with CShort when the form loads.
-        SaveSetting(My.Application.Info.AssemblyName, "Settings", "Form.State", Me.WindowState)
+        ' A minimized state is not stored, so the next start does not open minimized.
+        If Me.WindowState <> FormWindowState.Minimized Then
+            SaveSetting(My.Application.Info.AssemblyName, "Settings", "Form.State", Me.WindowState)
+        End If
         SaveSetting(My.Application.Info.AssemblyName, "Settings", "Form.Splitter", SplitMain.SplitterDistance)
     End Sub
 
@@ -252,14 +255,16 @@ Partial Class MainForm
     Private Sub AddonWatcher_Renamed(ByVal sender As System.Object, ByVal e As System.IO.RenamedEventArgs) Handles AddonWatcher.Renamed
         ' The watcher events are raised on the form's thread because SynchronizingObject is the
         ' form, so ConfirmReload can use controls.
-        If Directory.Exists(e.FullPath) Or e.OldName.ToLower.EndsWith(".toc") Then
+        If Directory.Exists(e.FullPath) Or e.OldName.ToLower.EndsWith(".toc") Or e.Name.ToLower.EndsWith(".toc") Then
             ConfirmReload()
         End If
     End Sub
 
     Private Sub AddonWatcher_Changed(ByVal sender As System.Object, ByVal e As System.IO.FileSystemEventArgs) Handles AddonWatcher.Changed, AddonWatcher.Created, AddonWatcher.Deleted
-        ' Any change to a .toc file asks for a reload.
-        If (Directory.Exists(e.FullPath) And e.ChangeType = IO.WatcherChangeTypes.Deleted) Or e.Name.ToLower.EndsWith(".toc") Then
+        ' Any change to a .toc file asks for a reload, and so does a folder created in the add-ons
+        ' folder or below it. A deleted folder no longer exists to be checked, so any entry deleted
+        ' straight from the add-ons folder asks too.
+        If (Directory.Exists(e.FullPath) And e.ChangeType = IO.WatcherChangeTypes.Created) Or (e.ChangeType = IO.WatcherChangeTypes.Deleted And Path.GetDirectoryName(e.Name) = "") Or e.Name.ToLower.EndsWith(".toc") Then
             ConfirmReload()
         End If
     End Sub

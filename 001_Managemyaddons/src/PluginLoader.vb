@@ -52,9 +52,10 @@ Friend Class PluginLoader
                         End If
                     End If
 
-                    ' A rejected plug-in stays skipped until its file changes.
+                    ' A rejected plug-in stays skipped until its file changes, and then starts
+                    ' disabled.
                     If strStatus = "-1" And blnDoquerty = False Then Continue For
-                    bytActivated = CType(strStatus, Boolean)
+                    bytActivated = CType(strStatus, Boolean) And strStatus <> "-1"
             End Select
             ' Saved before the test, so a plug-in that fails it is not tested again until its file
             ' changes.

@@ -40,6 +40,20 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub ClosingMinimizedKeepsTheNormalWindow()
+        Ui.Run(Sub()
+                   SaveSetting(Ui.AppName, "Settings", "Form.State", "0")
+                   Ui.Main.WindowState = FormWindowState.Minimized
+                   Application.DoEvents()
+                   ' Raised as the window's close button raises it; the program goes on running.
+                   GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(
+                       Ui.Main, New Object() {New FormClosingEventArgs(CloseReason.UserClosing, False)})
+                   Ui.Main.WindowState = FormWindowState.Normal
+                   Assert.Equal("0", GetSetting(Ui.AppName, "Settings", "Form.State"))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SavedGameFolderIsTaken()
         Ui.Run(Sub()
                    AddonModule.LocateWowFolder(Ui.Main.FolderBrowser)
@@ -259,8 +273,16 @@ Public Class JobTests
                                                     Ui.Main.AddonWatcher.EnableRaisingEvents = False
                                                     Assert.Contains("NewOne", Ui.Listed())
                                                 End Sub))
-        Finally
+            ' A folder moved out, as to the recycle bin, is reported alone, as Windows reports it.
             Directory.Delete(folder, True)
+            Assert.Equal(1, Ui.Answering("Yes", Sub()
+                                                    GetType(FileSystemWatcher).GetMethod("OnDeleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(
+                                                        Ui.Main.AddonWatcher, New Object() {New FileSystemEventArgs(WatcherChangeTypes.Deleted, Ui.Main.AddonWatcher.Path, "NewOne")})
+                                                    Application.DoEvents()
+                                                    Assert.DoesNotContain("NewOne", Ui.Listed())
+                                                End Sub))
+        Finally
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
         End Try
     End Sub
 
@@ -361,7 +383,8 @@ Public Class JobTests
                    Assert.Empty(AddonModule.Store.Plugins)
                    File.SetLastWriteTime(dll, Date.Now.AddMinutes(-1))
                    AddonModule.Store.LoadPlugins()
-                   Assert.Equal("True", GetSetting(Ui.AppName, key, "Status"))
+                   Assert.Equal("False", GetSetting(Ui.AppName, key, "Status"))
+                   SaveSetting(Ui.AppName, key, "Status", "True")
                End Sub)
         ' The feed is missing: the start reports it and goes on.
         Assert.Equal(1, Ui.Answering("OK", Sub() AddonModule.InitializeStores()))

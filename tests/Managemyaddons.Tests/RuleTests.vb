@@ -34,6 +34,7 @@ Public Class RuleTests
             "## Interface: 20300", "## Dependancies: Atlas", "## OptionalDependencies: LibA", "## OptionalDeps: LibB, LibC",
             "## SavedVariables: One", "## SavedVariables: Two", "# ## Title: a comment", "##Notes:no space: here",
             "## #Author: skipped", "## X-Embeds: Ace3, LibRock-1.0", "## X-Note: first", "## X-Note: second",
+            "## Title-enUS: Spell (English)", "## Title: Spell",
             "libs\AceOO-2.0\AceOO-2.0.xml", "Spell.lua"}))
         Ui.Run(Sub()
                    Dim saved As String = AddonModule.WowInstallPath
@@ -45,13 +46,14 @@ Public Class RuleTests
                        Assert.Equal("LibA, LibB, LibC", spell("optionaldeps"))
                        Assert.Equal("One, Two", spell("savedvariables"))
                        Assert.Equal("no space: here", spell("notes"))
-                       Assert.False(spell.ContainsKey("title"))
+                       Assert.Equal("Spell (English)", spell("title"))
+                       Assert.Equal("Spell", spell("origtitle"))
                        Assert.Equal("second", CType(spell("otherinfos"), SortedList)("X-Note"))
                        Assert.False(CType(spell("otherinfos"), SortedList).ContainsKey("#Author"))
                        Assert.True(CBool(spell("isace2")))
                        Assert.True(CBool(spell("isace3")))
                        Assert.True(CBool(spell("isrock")))
-                       Assert.Equal("Spell", Ui.Main.AddonList.Items("Spell").Text)
+                       Assert.Equal("Spell (English)", Ui.Main.AddonList.Items("Spell").Text)
                    Finally
                        AddonModule.WowInstallPath = saved
                    End Try
@@ -74,6 +76,9 @@ Public Class RuleTests
         named.RowName = ""
         Assert.False(cells.IsClickable(named))
         Assert.True(cells.IsClickable(named, CellListView.CellSet.KeyMode.ByName))
+        cells.AddRow(7)
+        Assert.True(cells.IsClickable(named))
+        Assert.False(cells.IsClickable(New CellListView.CellInfo2 With {.ColumnIndex = 7, .RowIndex = 1}))
     End Sub
 
     <Fact>
