@@ -50,7 +50,7 @@ Friend Class AddonInfoBox
                                 ' "-Ace2-".
                                 myCSFolder = Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.DefaultSettings("title"))
                                 myCSFolder = myCSFolder.Replace("-Ace2-", "")
-                                System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/search/?q=" + myCSFolder)
+                                System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/search/?q=" + Uri.EscapeDataString(myCSFolder))
                             ElseIf myResultCS = MsgBoxResult.Ignore Then
                                 System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/files/details/" + myElement("Link") + "/" + Manage_my_addons.AddonModule.DefaultSettings("folder").ToString.ToLower())
                             End If
@@ -112,7 +112,7 @@ Friend Class AddonInfoBox
                             ' list, the user can reload with True before it is selected. Answering
                             ' No leaves without checking any further entries.
                             If Not Manage_my_addons.MainForm.AddonList.Items.ContainsKey(myElement("Link").ToString) Then
-                                If MsgBox(String.Format(Manage_my_addons.AddonHelper.LocalStrings.Item("main.messages.addonnotavailableinview"), myElement("Link").ToString), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
+                                If MsgBox(String.Format(Manage_my_addons.AddonHelper.LocalStrings.Item("main.messages.addonnotavailableinview"), myElement("Link").ToString), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
                                     Manage_my_addons.AddonModule.ReloadAll(True)
                                 Else
                                     Exit Sub
@@ -169,8 +169,11 @@ Friend Class AddonInfoBox
         Else
             myDepListSplit = source(key).ToString.Split(","c)
         End If
-        ' The pieces are sorted before they are trimmed, so whitespace left from ", " separators
-        ' takes part in the ordering.
+        ' The pieces are trimmed before they are sorted, so whitespace left from ", " separators
+        ' takes no part in the ordering.
+        For myPos = 0 To UBound(myDepListSplit)
+            myDepListSplit(myPos) = myDepListSplit(myPos).Trim
+        Next
         Array.Sort(myDepListSplit)
         myPos = -1
         For Each myDep In myDepListSplit

@@ -150,7 +150,8 @@ Module AddonModule
         Dim highestInterface As Integer = AddonHelper.CurrentValue
         Dim newerCount As Integer = 0
 
-        AddonsByFolder = New Dictionary(Of String, SortedList)
+        ' Folder names are looked up as the game does, without regard to case.
+        AddonsByFolder = New Dictionary(Of String, SortedList)(StringComparer.OrdinalIgnoreCase)
         AddonDisplayNames = New Collection
 
         MainForm.InfoGroup.Text = AddonHelper.LocalStrings("main.grpaddon")
@@ -584,11 +585,12 @@ Module AddonModule
                     missingCount = 0
                     'numbers of deps and back relations
                     If addon.ContainsKey("requireddeps") And addon.Item("requireddeps") <> "" Then
-                        ' The count is taken from the raw text. For example, "A, B" gives 2.
-                        reqDepsCount = addon.Item("requireddeps").ToString.Split(",").Length
+                        ' The count is taken from the raw text, without empty pieces. For example,
+                        ' "A, B," gives 2.
+                        reqDepsCount = addon.Item("requireddeps").ToString.Split(",").Count(Function(dep) dep.Trim <> "")
                     End If
                     If addon.ContainsKey("optionaldeps") And addon.Item("optionaldeps") <> "" Then
-                        optDepsCount = addon.Item("optionaldeps").ToString.Split(",").Length
+                        optDepsCount = addon.Item("optionaldeps").ToString.Split(",").Count(Function(dep) dep.Trim <> "")
                     End If
                     If addon.ContainsKey("redeps") Then
                         reDepsCount = addon.Item("redeps").Count
@@ -613,7 +615,7 @@ Module AddonModule
                     loadWithCount = 0
                     loadedWithCount = 0
                     If addon.ContainsKey("loadwith") And addon.Item("loadwith") <> "" Then
-                        loadWithCount = addon.Item("loadwith").ToString.Split(",").Length
+                        loadWithCount = addon.Item("loadwith").ToString.Split(",").Count(Function(dep) dep.Trim <> "")
                     End If
                     If addon.ContainsKey("loadedwith") Then
                         loadedWithCount = addon.Item("loadedwith").Count
@@ -625,7 +627,7 @@ Module AddonModule
                     loadManagersCount = 0
                     loadManagedCount = 0
                     If addon.ContainsKey("loadmanagers") And addon.Item("loadmanagers") <> "" Then
-                        loadManagersCount = addon.Item("loadmanagers").ToString.Split(",").Length
+                        loadManagersCount = addon.Item("loadmanagers").ToString.Split(",").Count(Function(dep) dep.Trim <> "")
                     End If
                     If addon.ContainsKey("loadmanaged") Then
                         loadManagedCount = addon.Item("loadmanaged").Count

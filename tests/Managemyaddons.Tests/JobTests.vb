@@ -173,7 +173,7 @@ Public Class JobTests
                    Dim text As String = Ui.Main.InfoBox.Text
                    Assert.Equal("Atlas Map (English)", Ui.Main.InfoGroup.Text)
                    Assert.Contains("Original title: Atlas Map", text)
-                   Assert.Contains("Required dependencies: Blizzard_AuctionUI, MissingLib, LibCore", text)
+                   Assert.Contains("Required dependencies: Blizzard_AuctionUI, LibCore, MissingLib", text)
                    Assert.Contains("X-AceForum: 2715", text)
                    Assert.Contains("Extended information", text)
                    Assert.Contains("Loads along: Pack_Core", text)
