@@ -660,6 +660,8 @@ Module AddonModule
                     Next
                 Catch ex As Exception
                     MsgBox(String.Format(AddonHelper.LocalStrings("main.messages.addaddonerror"), addon.Item("folder"), ex.Message), MsgBoxStyle.Exclamation)
+                    ' The row is not listed, as its missing cells would break the sort.
+                    listItem.Remove()
                 End Try
                 listItem = Nothing
             End If

@@ -94,10 +94,11 @@ Public Class clsActualColumn
         _xmlDoc = New Xml.XmlDocument
         ' Without a resolver, external DTDs and entities are not fetched when the feed loads.
         _xmlDoc.XmlResolver = Nothing
-        _xmlDoc.Load(AddonListFile)
-
+        ' The prefix is registered before the load, so it resolves after a failed load too.
         _xmlNsMan = New Xml.XmlNamespaceManager(_xmlDoc.NameTable)
         _xmlNsMan.AddNamespace("wowaddon", "http://www.wowace.com/xmlns/wowaddon/")
+
+        _xmlDoc.Load(AddonListFile)
     End Sub
 
 End Class

@@ -404,6 +404,14 @@ Public Class JobTests
                    Assert.Equal("Other", Ui.Cell("Chronos", "IsOnWowace").Text)
                    Assert.Equal("No", Ui.Cell("Sea", "IsOnWowace").Text)
                End Sub)
+        ' An unreadable feed is reported once, at the first add-on; the others are looked up.
+        File.WriteAllText(Path.Combine(Path.GetTempPath(), "WowAceUpdater", "latest.xml"), "<rss><channel>")
+        Assert.Equal(1, Ui.Answering("OK", Sub()
+                                               AddonModule.ColumnData = Nothing
+                                               AddonModule.InitializeStores()
+                                               Ui.ShowColumns("AddonName", "IsOnWowace")
+                                               Assert.Equal(8, Ui.Main.AddonList.Items.Count)
+                                           End Sub))
     End Sub
 
     <Fact>
