@@ -16,7 +16,7 @@ Friend NotInheritable Class AboutForm
 
         Me.Text = String.Format(AddonHelper.LocalStrings("about.title"), title)
         ProductNameLabel.Text = My.Application.Info.ProductName
-        VersionLabel.Text = String.Format(AddonHelper.LocalStrings("about.version"), "0.8")
+        VersionLabel.Text = String.Format(AddonHelper.LocalStrings("about.version"), AddonHelper.ProgramVersion)
         CopyrightLabel.Text = CStr(AddonHelper.LocalStrings("about.copyright"))
 
         ' With no Readme.txt the text box stays empty and no message is shown.

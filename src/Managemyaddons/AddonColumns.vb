@@ -147,13 +147,13 @@ Friend Class AddonColumns
 
       Public Overrides Function GetBackColor() As System.Drawing.Color
          ' Interface values below 20000 get a red background with white text (see GetForeColor).
-         ' Otherwise a value lower than AddonHelper.CurrentValue is orange, a higher one is
+         ' Otherwise a value lower than AddonHelper.CurrentInterface is orange, a higher one is
          ' yellow, and an equal one keeps the default colour.
          If CInt(Addon("interface")) < 20000 Then
             Return Drawing.Color.Red
-         ElseIf CInt(Addon("interface")) < AddonHelper.CurrentValue Then
+         ElseIf CInt(Addon("interface")) < AddonHelper.CurrentInterface Then
             Return Drawing.Color.Orange
-         ElseIf CInt(Addon("interface")) > AddonHelper.CurrentValue Then
+         ElseIf CInt(Addon("interface")) > AddonHelper.CurrentInterface Then
             Return Drawing.Color.Yellow
          Else
             Return MyBase.GetBackColor

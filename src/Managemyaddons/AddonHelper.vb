@@ -14,22 +14,22 @@ Module AddonHelper
     Public Const LanguageVersion As String = "0.8"
     Const DefaultLibraries As String = "ace, acegui, bonusscanner, chronos, fetch, sea, seahooks, sky, spelllib, telepathy, wearme, reagentdata, chatthrottlelib, earth, firetree, toolbox-1.0, wholib, commchannel, crclib, crypt, iframefactory, lzwlib-1.0, pastmasterlib, seaspellbook, maplibrary, muxer, stubby"
     Public LocalStrings As SortedList
-    Public Const SupportedVersion As String = "0.8"
+    Public Const ProgramVersion As String = "0.8"
     Public Const EncodedToken As String = "EJSqfhVWPORgVaoTMFJbhw=="
     Public LanguageFiles As New Collection
-    Public DefaultValue As Integer = 20300
-    Public CurrentValue As Integer = DefaultValue
-    Public AddonCollection As New Collection
+    Public DefaultInterface As Integer = 20300
+    Public CurrentInterface As Integer = DefaultInterface
+    Public LibraryNames As New Collection
 #End Region
 
-    Public Sub LoadAddonNames()
-        AddonCollection.Clear()
-        Dim arrDefaultLibraries() As String = DefaultLibraries.Split(CChar(","))
+    Public Sub LoadLibraryNames()
+        LibraryNames.Clear()
+        Dim arrDefaultLibraries() As String = DefaultLibraries.Split(","c)
         Dim item As String
         For Each item In arrDefaultLibraries
             ' Collection keys must be unique, so a name listed twice throws ArgumentException.
             ' Because names are trimmed and lowercased first, " Ace" and "ace" also clash.
-            AddonCollection.Add(item.Trim.ToLower, item.Trim.ToLower)
+            LibraryNames.Add(item.Trim.ToLower, item.Trim.ToLower)
         Next
     End Sub
 
@@ -174,8 +174,8 @@ Module AddonHelper
                         Exit For
                     ElseIf lineNumber = 2 Then
                         itemIndex = languageCombo.Items.Add(line)
-                        ' Preselects the entry whose file name equals AddonModule.CachedFolder.
-                        If AddonModule.CachedFolder = IO.Path.GetFileName(filePath) Then
+                        ' Preselects the entry whose file name equals AddonModule.LanguageFile.
+                        If AddonModule.LanguageFile = IO.Path.GetFileName(filePath) Then
                             languageCombo.SelectedIndex = itemIndex
                         End If
                         languageName = line

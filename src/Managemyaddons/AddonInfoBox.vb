@@ -33,7 +33,7 @@ Friend Class AddonInfoBox
         ' A character counts as a link only because it is Color.Blue, the color AppendLink writes
         ' in. Any other text written in blue would also react to clicks and show the hand cursor.
         If Me.SelectionColor = Color.Blue Then
-            For Each myElement In Manage_my_addons.AddonModule.FilterItems
+            For Each myElement In Manage_my_addons.AddonModule.InfoLinks
                 ' The range is inclusive on both ends. For example, a three-character link written
                 ' at offset 10 stores Begin 10 and End 13, so clicks mapped to 10 through 13 all
                 ' match it.
@@ -48,11 +48,11 @@ Friend Class AddonInfoBox
                             If myResultCS = MsgBoxResult.Retry Then
                                 ' The search term is the title without color codes and without
                                 ' "-Ace2-".
-                                myCSFolder = Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.DefaultSettings("title"))
+                                myCSFolder = Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.SelectedAddon("title"))
                                 myCSFolder = myCSFolder.Replace("-Ace2-", "")
                                 System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/search/?q=" + Uri.EscapeDataString(myCSFolder))
                             ElseIf myResultCS = MsgBoxResult.Ignore Then
-                                System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/files/details/" + myElement("Link") + "/" + Manage_my_addons.AddonModule.DefaultSettings("folder").ToString.ToLower())
+                                System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/files/details/" + myElement("Link") + "/" + Manage_my_addons.AddonModule.SelectedAddon("folder").ToString.ToLower())
                             End If
                         Case "x-relsite-ui.wow"
                             System.Diagnostics.Process.Start("http://ui.worldofwar.net/ui.php?id=" + myElement("Link"))
@@ -64,8 +64,8 @@ Friend Class AddonInfoBox
                         ' names must match those read in ShowAddonInfo.
                         Case "/notes"
                             With Manage_my_addons.NotesForm
-                                .Text = Manage_my_addons.AddonHelper.LocalStrings("notes.title") & " - " & Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.DefaultSettings("title"))
-                                .SettingPrefix = Manage_my_addons.AddonModule.DefaultSettings("folder")
+                                .Text = Manage_my_addons.AddonHelper.LocalStrings("notes.title") & " - " & Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.SelectedAddon("title"))
+                                .SettingPrefix = Manage_my_addons.AddonModule.SelectedAddon("folder")
                                 .NotesBox.Text = GetSetting(My.Application.Info.AssemblyName, "Notes", .SettingPrefix & ".Notes", "")
                                 .UrlBox1.Text = GetSetting(My.Application.Info.AssemblyName, "Notes", .SettingPrefix & ".URL1", "")
                                 .UrlBox2.Text = GetSetting(My.Application.Info.AssemblyName, "Notes", .SettingPrefix & ".URL2", "")
@@ -85,7 +85,7 @@ Friend Class AddonInfoBox
                                         ' "Interface\AddOns\", so WowInstallPath has to end with a
                                         ' backslash. The folder keeps its name under the chosen
                                         ' target.
-                                        My.Computer.FileSystem.MoveDirectory(Manage_my_addons.AddonModule.WowInstallPath & "Interface\AddOns\" & Manage_my_addons.AddonModule.DefaultSettings("folder"), Path.Combine(Manage_my_addons.MainForm.FolderBrowser.SelectedPath, CStr(Manage_my_addons.AddonModule.DefaultSettings("folder"))), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+                                        My.Computer.FileSystem.MoveDirectory(Manage_my_addons.AddonModule.WowInstallPath & "Interface\AddOns\" & Manage_my_addons.AddonModule.SelectedAddon("folder"), Path.Combine(Manage_my_addons.MainForm.FolderBrowser.SelectedPath, CStr(Manage_my_addons.AddonModule.SelectedAddon("folder"))), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                                     Catch ex As Exception
                                         myResult = False
                                     End Try
@@ -100,7 +100,7 @@ Friend Class AddonInfoBox
                             Dim myDeleteRes As FileIO.RecycleOption = FileIO.RecycleOption.SendToRecycleBin
                             Dim myResult As Boolean = True
                             Try
-                                My.Computer.FileSystem.DeleteDirectory(Manage_my_addons.AddonModule.WowInstallPath & "Interface\AddOns\" & Manage_my_addons.AddonModule.DefaultSettings("folder"), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, myDeleteRes, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+                                My.Computer.FileSystem.DeleteDirectory(Manage_my_addons.AddonModule.WowInstallPath & "Interface\AddOns\" & Manage_my_addons.AddonModule.SelectedAddon("folder"), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, myDeleteRes, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                             Catch ex As Exception
                                 myResult = False
                             End Try
@@ -210,7 +210,7 @@ Friend Class AddonInfoBox
     End Sub
 
     ''' <summary>
-    ''' Writes linkText in blue and records its range and action in FilterItems. The default action
+    ''' Writes linkText in blue and records its range and action in InfoLinks. The default action
     ''' "/" means: jump to the add-on named linkText.
     ''' </summary>
     Private Sub AppendLink(ByVal linkText As String, Optional ByVal style As System.Drawing.FontStyle = System.Drawing.FontStyle.Bold, Optional ByVal newLine As Boolean = False, Optional ByVal alignment As System.Windows.Forms.HorizontalAlignment = Windows.Forms.HorizontalAlignment.Left, Optional ByVal trailingSpace As Boolean = False, Optional ByVal action As String = "/")
@@ -235,8 +235,8 @@ Friend Class AddonInfoBox
         ' case.
         Do
             myCount += 1
-        Loop While FilterItems.Contains(linkText & myCount)
-        FilterItems.Add(myElement, linkText & myCount)
+        Loop While InfoLinks.Contains(linkText & myCount)
+        InfoLinks.Add(myElement, linkText & myCount)
         ' With newLine True, this trailing space also ends the line after the link.
         If trailingSpace Then WriteText(" ", , , , True, alignment)
     End Sub
@@ -281,68 +281,68 @@ Friend Class AddonInfoBox
         Me.SelectionFont = New System.Drawing.Font(myFont.FontFamily, myFont.Size, FontStyle.Regular)
     End Sub
     ''' <summary>
-    ''' Appends the full info text for the add-on in DefaultSettings. The link ranges depend on this
+    ''' Appends the full info text for the add-on in SelectedAddon. The link ranges depend on this
     ''' write order.
     ''' </summary>
     Public Sub ShowAddonInfo()
-        If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("origtitle") Then
+        If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("origtitle") Then
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.origtitle") & ": ", System.Drawing.FontStyle.Bold)
-            WriteText(Manage_my_addons.AddonModule.DefaultSettings("origtitle"), , , , True)
+            WriteText(Manage_my_addons.AddonModule.SelectedAddon("origtitle"), , , , True)
         End If
         WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.description") & ": ", System.Drawing.FontStyle.Bold)
-        WriteText(Manage_my_addons.AddonModule.DefaultSettings("notes"), , , "-", True)
+        WriteText(Manage_my_addons.AddonModule.SelectedAddon("notes"), , , "-", True)
 
-        ' FilterItems is rebuilt from here on, so the title and description above must not contain
+        ' InfoLinks is rebuilt from here on, so the title and description above must not contain
         ' links. Begin and End are absolute offsets into Text, so the box must hold only this
         ' output for clicks to land on the right entry.
-        Manage_my_addons.AddonModule.FilterItems = New Collection
+        Manage_my_addons.AddonModule.InfoLinks = New Collection
         WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.requireddeps") & ": ", System.Drawing.FontStyle.Bold)
-        If Manage_my_addons.AddonModule.DefaultSettings.Item("reqdepscount") > 0 Then
-            AppendDependencyList(Manage_my_addons.AddonModule.DefaultSettings, "requireddeps")
+        If Manage_my_addons.AddonModule.SelectedAddon.Item("reqdepscount") > 0 Then
+            AppendDependencyList(Manage_my_addons.AddonModule.SelectedAddon, "requireddeps")
         Else
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("none") & ControlChars.CrLf)
         End If
         WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.optionaldeps") & ": ", System.Drawing.FontStyle.Bold)
-        If Manage_my_addons.AddonModule.DefaultSettings.Item("optdepscount") > 0 Then
-            AppendDependencyList(Manage_my_addons.AddonModule.DefaultSettings, "optionaldeps", True)
+        If Manage_my_addons.AddonModule.SelectedAddon.Item("optdepscount") > 0 Then
+            AppendDependencyList(Manage_my_addons.AddonModule.SelectedAddon, "optionaldeps", True)
         Else
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("none") & ControlChars.CrLf)
         End If
         WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.reqredeps") & ": ", System.Drawing.FontStyle.Bold)
         ' This count is used as a Boolean, so any nonzero value lists the entries.
-        If Manage_my_addons.AddonModule.DefaultSettings.Item("redepscount") Then
+        If Manage_my_addons.AddonModule.SelectedAddon.Item("redepscount") Then
             ' Reverse dependencies come as a collection. They are joined into one string and
             ' passed with an empty key.
-            AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.DefaultSettings.Item("redeps"), ", "), "")
+            AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.SelectedAddon.Item("redeps"), ", "), "")
         Else
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("none"), , , , True)
         End If
         WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.optredeps") & ": ", System.Drawing.FontStyle.Bold)
-        If Manage_my_addons.AddonModule.DefaultSettings.Item("reoptdepscount") > 0 Then
-            AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.DefaultSettings.Item("reoptdeps"), ", "), "", True)
+        If Manage_my_addons.AddonModule.SelectedAddon.Item("reoptdepscount") > 0 Then
+            AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.SelectedAddon.Item("reoptdeps"), ", "), "", True)
         Else
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("none"), , , , True)
         End If
 
-        If Manage_my_addons.AddonModule.DefaultSettings("otherinfos").Count() > 0 Then
+        If Manage_my_addons.AddonModule.SelectedAddon("otherinfos").Count() > 0 Then
             Dim myItemString As String
 
             WriteText(ControlChars.CrLf & Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.otherinfos") & ":", System.Drawing.FontStyle.Bold Or FontStyle.Underline, , , True)
-            For Each myItemString In Manage_my_addons.AddonModule.DefaultSettings("otherinfos").Keys
+            For Each myItemString In Manage_my_addons.AddonModule.SelectedAddon("otherinfos").Keys
                 WriteText(myItemString & ": ", System.Drawing.FontStyle.Bold)
                 ' Only these five keys become links. The lowercased key is stored as the action
                 ' and must match a case in MouseDown.
                 If (myItemString.ToLower = "x-relsite-wowi") Or (myItemString.ToLower = "x-relsite-curse") Or (myItemString.ToLower = "x-relsite-ui.wow") Or (myItemString.ToLower = "x-aceforum") Or (myItemString.ToLower = "x-wowiportal") Then
-                    AppendLink(Manage_my_addons.AddonModule.DefaultSettings("otherinfos").Item(myItemString), FontStyle.Bold, False, False, True, myItemString.ToLower)
+                    AppendLink(Manage_my_addons.AddonModule.SelectedAddon("otherinfos").Item(myItemString), FontStyle.Bold, False, False, True, myItemString.ToLower)
                 Else
-                    WriteText(Manage_my_addons.AddonModule.DefaultSettings("otherinfos").Item(myItemString), , , , True)
+                    WriteText(Manage_my_addons.AddonModule.SelectedAddon("otherinfos").Item(myItemString), , , , True)
                 End If
             Next myItemString
         End If
-        Dim myNotes As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.DefaultSettings("folder") & ".Notes", "")
-        Dim myURL1 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.DefaultSettings("folder") & ".URL1", "")
-        Dim myURL2 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.DefaultSettings("folder") & ".URL2", "")
-        Dim myURL3 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.DefaultSettings("folder") & ".URL3", "")
+        Dim myNotes As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.SelectedAddon("folder") & ".Notes", "")
+        Dim myURL1 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.SelectedAddon("folder") & ".URL1", "")
+        Dim myURL2 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.SelectedAddon("folder") & ".URL2", "")
+        Dim myURL3 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.SelectedAddon("folder") & ".URL3", "")
         ' Set when the personal notes section, with its own edit link, is shown. It suppresses the
         ' separate add-notes link at the bottom.
         Dim myNSHR As Boolean = False
@@ -375,18 +375,18 @@ Friend Class AddonInfoBox
             WriteText(ControlChars.CrLf & Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos"), System.Drawing.FontStyle.Bold Or FontStyle.Underline, , , True)
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.interface") & ": ", System.Drawing.FontStyle.Bold)
-            WriteText(Manage_my_addons.AddonModule.DefaultSettings("interface"), , , , True)
+            WriteText(Manage_my_addons.AddonModule.SelectedAddon("interface"), , , , True)
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.defaultstate") & ": ", System.Drawing.FontStyle.Bold)
             ' A missing key means On. "1" or "enabled" means On, and "0" or "disabled" means Off.
             ' Any other value is shown quoted between (???) markers.
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("defaultstate") Then
-                If (Manage_my_addons.AddonModule.DefaultSettings("defaultstate") = "1") Or (Manage_my_addons.AddonModule.DefaultSettings("defaultstate").ToString.ToLower.Trim = "enabled") Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("defaultstate") Then
+                If (Manage_my_addons.AddonModule.SelectedAddon("defaultstate") = "1") Or (Manage_my_addons.AddonModule.SelectedAddon("defaultstate").ToString.ToLower.Trim = "enabled") Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("On"), , , , True)
-                ElseIf (Manage_my_addons.AddonModule.DefaultSettings("defaultstate") = "0") Or (Manage_my_addons.AddonModule.DefaultSettings("defaultstate").ToString.ToLower.Trim = "disabled") Then
+                ElseIf (Manage_my_addons.AddonModule.SelectedAddon("defaultstate") = "0") Or (Manage_my_addons.AddonModule.SelectedAddon("defaultstate").ToString.ToLower.Trim = "disabled") Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("Off"), , , , True)
                 Else
-                    WriteText("(???) " & """" & Manage_my_addons.AddonModule.DefaultSettings("defaultstate") & """" & " (???)", , , , True)
+                    WriteText("(???) " & """" & Manage_my_addons.AddonModule.SelectedAddon("defaultstate") & """" & " (???)", , , , True)
                 End If
             Else
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("On"), , , , True)
@@ -394,49 +394,49 @@ Friend Class AddonInfoBox
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.loadondemand") & ": ", System.Drawing.FontStyle.Bold)
             ' A missing key means No. Values are read the same way as defaultstate.
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("loadondemand") Then
-                If (Manage_my_addons.AddonModule.DefaultSettings("loadondemand") = "1") Or (Manage_my_addons.AddonModule.DefaultSettings("loadondemand").ToString.ToLower.Trim = "enabled") Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("loadondemand") Then
+                If (Manage_my_addons.AddonModule.SelectedAddon("loadondemand") = "1") Or (Manage_my_addons.AddonModule.SelectedAddon("loadondemand").ToString.ToLower.Trim = "enabled") Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("Yes"), , , , True)
-                ElseIf (Manage_my_addons.AddonModule.DefaultSettings("loadondemand") = "0") Or (Manage_my_addons.AddonModule.DefaultSettings("loadondemand").ToString.ToLower.Trim = "disabled") Then
+                ElseIf (Manage_my_addons.AddonModule.SelectedAddon("loadondemand") = "0") Or (Manage_my_addons.AddonModule.SelectedAddon("loadondemand").ToString.ToLower.Trim = "disabled") Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("No"), , , , True)
                 Else
-                    WriteText("(???) " & """" & Manage_my_addons.AddonModule.DefaultSettings("loadondemand") & """" & " (???)", , , , True)
+                    WriteText("(???) " & """" & Manage_my_addons.AddonModule.SelectedAddon("loadondemand") & """" & " (???)", , , , True)
                 End If
             Else
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("No"), , , , True)
             End If
 
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("loadmanagers") Then
-                If Manage_my_addons.AddonModule.DefaultSettings("loadmanagerscount") > 0 Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("loadmanagers") Then
+                If Manage_my_addons.AddonModule.SelectedAddon("loadmanagerscount") > 0 Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.loadmanagers") & ": ", System.Drawing.FontStyle.Bold)
-                    AppendDependencyList(Manage_my_addons.AddonModule.DefaultSettings, "loadmanagers", True)
+                    AppendDependencyList(Manage_my_addons.AddonModule.SelectedAddon, "loadmanagers", True)
                 End If
             End If
 
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("loadmanaged") Then
-                If Manage_my_addons.AddonModule.DefaultSettings.Item("loadmanagedcount") > 0 Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("loadmanaged") Then
+                If Manage_my_addons.AddonModule.SelectedAddon.Item("loadmanagedcount") > 0 Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.loadmanaged") & ": ", System.Drawing.FontStyle.Bold)
-                    AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.DefaultSettings("loadmanaged"), ", "), "", True)
+                    AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.SelectedAddon("loadmanaged"), ", "), "", True)
                 End If
             End If
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.loadwith") & ": ", System.Drawing.FontStyle.Bold)
-            If Manage_my_addons.AddonModule.DefaultSettings.Item("loadwithcount") > 0 Then
-                AppendDependencyList(Manage_my_addons.AddonModule.DefaultSettings, "loadwith", True)
+            If Manage_my_addons.AddonModule.SelectedAddon.Item("loadwithcount") > 0 Then
+                AppendDependencyList(Manage_my_addons.AddonModule.SelectedAddon, "loadwith", True)
             Else
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("none"), , , , True)
             End If
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.loadedwith") & ": ", System.Drawing.FontStyle.Bold)
-            If Manage_my_addons.AddonModule.DefaultSettings.Item("loadedwithcount") > 0 Then
-                AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.DefaultSettings.Item("loadedwith"), ", "), "", True)
+            If Manage_my_addons.AddonModule.SelectedAddon.Item("loadedwithcount") > 0 Then
+                AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.SelectedAddon.Item("loadedwith"), ", "), "", True)
             Else
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("none"), , , , True)
             End If
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.savedvariables") & ": ", System.Drawing.FontStyle.Bold)
             ' A key that is present but blank counts as No.
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("savedvariables") Then
-                If Manage_my_addons.AddonModule.DefaultSettings.Item("savedvariables").ToString.Trim <> "" Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("savedvariables") Then
+                If Manage_my_addons.AddonModule.SelectedAddon.Item("savedvariables").ToString.Trim <> "" Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("Yes"), , , , True)
                 Else
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("No"), , , , True)
@@ -446,8 +446,8 @@ Friend Class AddonInfoBox
             End If
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.savedvariablespercharacter") & ": ", System.Drawing.FontStyle.Bold)
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("savedvariablespercharacter") Then
-                If Manage_my_addons.AddonModule.DefaultSettings.Item("savedvariablespercharacter").ToString.Trim <> "" Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("savedvariablespercharacter") Then
+                If Manage_my_addons.AddonModule.SelectedAddon.Item("savedvariablespercharacter").ToString.Trim <> "" Then
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("Yes"), , , , True)
                 Else
                     WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("No"), , , , True)
@@ -457,27 +457,27 @@ Friend Class AddonInfoBox
             End If
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.libbased") & ": ", System.Drawing.FontStyle.Bold)
-            WriteText(Manage_my_addons.AddonColumns.LibBasedColumn.BuildLibBasedText(Manage_my_addons.AddonModule.DefaultSettings, True), , , , True)
+            WriteText(Manage_my_addons.AddonColumns.LibBasedColumn.BuildLibBasedText(Manage_my_addons.AddonModule.SelectedAddon, True), , , , True)
 
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("packagecontent") Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("packagecontent") Then
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.packagecontent") & ": ", System.Drawing.FontStyle.Bold)
-                AppendDependencyList(Manage_my_addons.AddonModule.DefaultSettings, "packagecontent", True)
+                AppendDependencyList(Manage_my_addons.AddonModule.SelectedAddon, "packagecontent", True)
             End If
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("packageparent") Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("packageparent") Then
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.packagecontentof") & ": ", System.Drawing.FontStyle.Bold)
-                AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.DefaultSettings("packageparent"), ", "), "", True)
+                AppendDependencyList(Manage_my_addons.AddonHelper.JoinCollection(Manage_my_addons.AddonModule.SelectedAddon("packageparent"), ", "), "", True)
             End If
 
             WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.library") & ": ", System.Drawing.FontStyle.Bold)
-            If Manage_my_addons.AddonModule.DefaultSettings.Item("islibrary") = True Then
+            If Manage_my_addons.AddonModule.SelectedAddon.Item("islibrary") = True Then
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("Yes"), , , , True)
             Else
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("No"), , , , True)
             End If
 
-            If Manage_my_addons.AddonModule.DefaultSettings.ContainsKey("x-embeds") Then
+            If Manage_my_addons.AddonModule.SelectedAddon.ContainsKey("x-embeds") Then
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.extinfos.embeds") & ": ", System.Drawing.FontStyle.Bold)
-                AppendDependencyList(Manage_my_addons.AddonModule.DefaultSettings, "x-embeds", True)
+                AppendDependencyList(Manage_my_addons.AddonModule.SelectedAddon, "x-embeds", True)
             End If
 
             WriteText(ControlChars.CrLf)

@@ -11,7 +11,7 @@ Module AddonModule
     Public AccountPath As String 'path to the account folder ONLY for character select
     Public AppDirectory As String = AppDomain.CurrentDomain.BaseDirectory 'my app folder
 
-    Public CachedFolder As String
+    Public LanguageFile As String
 
     Public AddonDisplayNames As Collection 'display name of every addon, keyed by folder name
 
@@ -32,8 +32,8 @@ Module AddonModule
 
     Public Layout As ColumnManager
     Public Store As PluginLoader
-    Public FilterItems As Collection
-    Public DefaultSettings As SortedList
+    Public InfoLinks As Collection
+    Public SelectedAddon As SortedList
 
     ''' <summary>
     ''' Order: the registry value, then a saved path (which overrides it), then the folder
@@ -147,7 +147,7 @@ Module AddonModule
     ''' </summary>
     Public Sub LoadAddons()
         'highest interface number found and number of addons with a higher interface than the current one
-        Dim highestInterface As Integer = AddonHelper.CurrentValue
+        Dim highestInterface As Integer = AddonHelper.CurrentInterface
         Dim newerCount As Integer = 0
 
         ' Folder names are looked up as the game does, without regard to case.
@@ -260,7 +260,7 @@ Module AddonModule
                                         If highestInterface < interfaceNumber Then 'holds the newest interface number found
                                             highestInterface = interfaceNumber
                                         End If
-                                        If interfaceNumber > AddonHelper.CurrentValue Then 'number of addons with higher interface number than current
+                                        If interfaceNumber > AddonHelper.CurrentInterface Then 'number of addons with higher interface number than current
                                             newerCount += 1
                                         End If
                                     End If
@@ -382,8 +382,8 @@ Module AddonModule
                 addonInfo.Add("isrock", flag_is_rock)
 
                 ' An addon counts as a library if its lower case, trimmed folder name is in
-                ' AddonHelper.AddonCollection, or if its toc says "X-Category: Library".
-                If AddonHelper.AddonCollection.Contains(folderName.ToString.ToLower.Trim) Or namelist_islibrary = True Then
+                ' AddonHelper.LibraryNames, or if its toc says "X-Category: Library".
+                If AddonHelper.LibraryNames.Contains(folderName.ToString.ToLower.Trim) Or namelist_islibrary = True Then
                     addonInfo.Add("islibrary", True)
                 Else
                     addonInfo.Add("islibrary", False)
@@ -439,10 +439,10 @@ Module AddonModule
         Next
 
         'print number of addons with higher toc interface than the current one
-        If highestInterface > AddonHelper.CurrentValue Then
-            If MsgBox(String.Format(AddonHelper.LocalStrings("main.messages.newinterfacenum"), highestInterface.ToString, AddonHelper.CurrentValue.ToString, newerCount.ToString), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+        If highestInterface > AddonHelper.CurrentInterface Then
+            If MsgBox(String.Format(AddonHelper.LocalStrings("main.messages.newinterfacenum"), highestInterface.ToString, AddonHelper.CurrentInterface.ToString, newerCount.ToString), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                 SaveSetting(My.Application.Info.AssemblyName, "Settings", "Interface", highestInterface.ToString)
-                AddonHelper.CurrentValue = highestInterface
+                AddonHelper.CurrentInterface = highestInterface
             End If
         End If
 
@@ -916,10 +916,10 @@ Module AddonModule
         last_remind_datum = GetSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemind", DateAndTime.Now.ToString)
         ' A different stored version resets the date, so the months count from the first start
         ' with this version.
-        If lastVersion <> "0.8" Then
+        If lastVersion <> AddonHelper.ProgramVersion Then
             'RESET INVALID VERSION STRING
             last_remind_datum = Now
-            SaveSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemindVersion", "0.8")
+            SaveSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemindVersion", AddonHelper.ProgramVersion)
             SaveSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemind", DateAndTime.Now.ToString)
         End If
 
@@ -929,7 +929,7 @@ Module AddonModule
         monthsSince = DateAndTime.DateDiff(DateInterval.Month, last_remind_datum, DateAndTime.Now)
         If monthsSince >= 4 Then 'only remind after four months
             Dim answer As MsgBoxResult
-            answer = MsgBox(String.Format(AddonHelper.LocalStrings("main.messages.versioncheck"), monthsSince.ToString, "0.8"), MsgBoxStyle.YesNoCancel)
+            answer = MsgBox(String.Format(AddonHelper.LocalStrings("main.messages.versioncheck"), monthsSince.ToString, AddonHelper.ProgramVersion), MsgBoxStyle.YesNoCancel)
             If answer = MsgBoxResult.Yes Then
                 Process.Start("http://wow.curse.com/downloads/details/2771/")
             End If

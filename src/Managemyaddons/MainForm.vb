@@ -65,12 +65,12 @@ Partial Class MainForm
         End If
         ' A trailing backslash is needed because file names are appended directly to AppDirectory.
         If AppDirectory.EndsWith("\") = False Then AppDirectory = AppDirectory + "\"
-        CachedFolder = GetSetting(My.Application.Info.AssemblyName, "Settings", "Language", "")
+        LanguageFile = GetSetting(My.Application.Info.AssemblyName, "Settings", "Language", "")
         ' An empty value or one containing a backslash is not taken as a language file name, so
         ' the user picks one and the setting is read again.
-        If CachedFolder = "" Or CachedFolder.Contains("\") Then
+        If LanguageFile = "" Or LanguageFile.Contains("\") Then
             LanguageForm.ShowDialog()
-            CachedFolder = GetSetting(My.Application.Info.AssemblyName, "Settings", "Language", "")
+            LanguageFile = GetSetting(My.Application.Info.AssemblyName, "Settings", "Language", "")
         End If
 
         ' Language - initialize
@@ -82,8 +82,8 @@ Partial Class MainForm
             Application.Exit()
             Exit Sub
         End If
-        If CachedFolder <> "English.lng" Then
-            If LoadLanguageFile(CachedFolder) = False Then
+        If LanguageFile <> "English.lng" Then
+            If LoadLanguageFile(LanguageFile) = False Then
                 MsgBox("Selected language file not found or outdated. Using default.", MsgBoxStyle.Exclamation)
             End If
         End If
@@ -120,11 +120,11 @@ Partial Class MainForm
         ' The watcher path is only known after the game folder is located.
         Me.AddonWatcher.Path = WowInstallPath & "Interface\AddOns"
         Me.AddonWatcher.EnableRaisingEvents = True
-        CurrentValue = GetSetting(My.Application.Info.AssemblyName, "Settings", "Interface", CurrentValue)
-        ' A stored interface value below DefaultValue is raised to DefaultValue.
-        If CurrentValue < DefaultValue Then CurrentValue = DefaultValue
+        CurrentInterface = GetSetting(My.Application.Info.AssemblyName, "Settings", "Interface", CurrentInterface)
+        ' A stored interface value below DefaultInterface is raised to DefaultInterface.
+        If CurrentInterface < DefaultInterface Then CurrentInterface = DefaultInterface
         InitializeStores()
-        LoadAddonNames()
+        LoadLibraryNames()
         ReloadAll(False)
         ' Show testrelease warning
         If LocalStrings.ContainsKey("main.messages.testrelease") Then
@@ -185,7 +185,7 @@ Partial Class MainForm
         ' are.
         If AddonList.SelectedItems.Count > 0 Then
             InfoBox.Text = ""
-            DefaultSettings = AddonsByFolder(AddonList.SelectedItems.Item(0).Name)
+            SelectedAddon = AddonsByFolder(AddonList.SelectedItems.Item(0).Name)
 
             InfoGroup.Text = AddonList.SelectedItems.Item(0).Text
             InfoBox.ShowAddonInfo()

@@ -26,7 +26,7 @@ Partial Friend Class SettingsForm
         ' Booleans are saved with ToString as "True" or "False", which CBool reads back.
         HideExtInfosCheckBox.Checked = CBool(GetSetting(My.Application.Info.AssemblyName, "Settings", "HideExtInfos", "False"))
         HideLibsCheckBox.Checked = CBool(GetSetting(My.Application.Info.AssemblyName, "Settings", "HideLibs", "False"))
-        InterfaceTextBox.Text = GetSetting(My.Application.Info.AssemblyName, "Settings", "Interface", AddonHelper.CurrentValue)
+        InterfaceTextBox.Text = GetSetting(My.Application.Info.AssemblyName, "Settings", "Interface", AddonHelper.CurrentInterface)
 
         ' Resetting the account choice is only offered when one is stored. The OK handler checks
         ' Enabled as well as Checked.
@@ -54,8 +54,8 @@ Partial Friend Class SettingsForm
 
         ' The mask check above means the text is five digits, so the conversion gets a numeric
         ' string.
-        If Convert.ToInt32(InterfaceTextBox.Text) < AddonHelper.DefaultValue Then
-            MsgBox(String.Format(AddonHelper.LocalStrings.Item("settings.messages.tolowinterfacenum"), InterfaceTextBox.Text, AddonHelper.DefaultValue), MsgBoxStyle.Critical)
+        If Convert.ToInt32(InterfaceTextBox.Text) < AddonHelper.DefaultInterface Then
+            MsgBox(String.Format(AddonHelper.LocalStrings.Item("settings.messages.tolowinterfacenum"), InterfaceTextBox.Text, AddonHelper.DefaultInterface), MsgBoxStyle.Critical)
             Exit Sub
         End If
 
@@ -77,16 +77,16 @@ Partial Friend Class SettingsForm
             AddonModule.AccountPath = ""
             Resetted = True
         End If
-        ' These comparisons must run before the new values are stored, because CurrentValue is
+        ' These comparisons must run before the new values are stored, because CurrentInterface is
         ' overwritten below.
         If AddonModule.HideLibraries <> HideLibsCheckBox.Checked Then Resetted = True
-        If AddonHelper.CurrentValue <> Convert.ToInt32(InterfaceTextBox.Text) Then Resetted = True
+        If AddonHelper.CurrentInterface <> Convert.ToInt32(InterfaceTextBox.Text) Then Resetted = True
         ' A trailing backslash does not count as a change. Stored "C:\WoW\" against typed "C:\WoW"
         ' is equal here.
-        If AddonModule.CachedFolder <> SelLng Or ( _
+        If AddonModule.LanguageFile <> SelLng Or ( _
         AddonModule.WowInstallPath <> WowPathTextBox.Text And AddonModule.WowInstallPath <> WowPathTextBox.Text & "\" _
         ) Then IFChanged = True
-        AddonHelper.CurrentValue = Convert.ToInt32(InterfaceTextBox.Text)
+        AddonHelper.CurrentInterface = Convert.ToInt32(InterfaceTextBox.Text)
         ' Cleared before closing so any later language change shows no restart notice.
         IsInitialized = False
         If IFChanged Then

@@ -179,7 +179,7 @@ Public Class JobTests
                    Assert.Contains("Loads along: Pack_Core", text)
                    Assert.Contains("Embeds: Ace2", text)
                    Dim links As New List(Of String)
-                   For Each link As Collection In AddonModule.FilterItems
+                   For Each link As Collection In AddonModule.InfoLinks
                        links.Add(CStr(link("action")) & " " & CStr(link("Link")))
                    Next
                    Assert.Contains("/ LibCore", links)
@@ -330,7 +330,7 @@ Public Class JobTests
                        Assert.Equal("English.lng", GetSetting(Ui.AppName, "Settings", "Language"))
                        Assert.Equal(Ui.GameFolder, GetSetting(Ui.AppName, "Settings", "WowPath"))
                        Assert.Equal("20400", GetSetting(Ui.AppName, "Settings", "Interface"))
-                       Assert.Equal(20400, AddonHelper.CurrentValue)
+                       Assert.Equal(20400, AddonHelper.CurrentInterface)
                        Assert.DoesNotContain("Sea", Ui.Listed())
                        Ui.Main.AddonList.Items("Atlas").Selected = True
                        Assert.DoesNotContain("Extended information", Ui.Main.InfoBox.Text)
@@ -338,7 +338,7 @@ Public Class JobTests
                        SaveSetting(Ui.AppName, "Settings", "Interface", "20300")
                        SaveSetting(Ui.AppName, "Settings", "HideLibs", "False")
                        SaveSetting(Ui.AppName, "Settings", "HideExtInfos", "False")
-                       AddonHelper.CurrentValue = 20300
+                       AddonHelper.CurrentInterface = 20300
                    End Try
                End Sub)
     End Sub
