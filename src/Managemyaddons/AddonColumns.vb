@@ -3,7 +3,7 @@ Imports MAVPluginBase
 Friend Class AddonColumns
 
    Private _columns As Dictionary(Of String, clsAddonInfoBase)
-   Private _addonList As SortedList = New SortedList
+   Private _addon As SortedList = New SortedList
 
    Public ReadOnly Property Columns() As Dictionary(Of String, clsAddonInfoBase)
       Get
@@ -11,9 +11,9 @@ Friend Class AddonColumns
       End Get
    End Property
 
-   Public Property AddonList() As SortedList
+   Public Property Addon() As SortedList
       Set(ByVal value As SortedList)
-         Me._addonList = value
+         Me._addon = value
          ' Every column's Addon is set from this one list, so after each assignment all columns
          ' describe the same add-on.
          For Each kvp As KeyValuePair(Of String, clsAddonInfoBase) In _columns
@@ -21,7 +21,7 @@ Friend Class AddonColumns
          Next
       End Set
       Get
-         Return Me._addonList
+         Return Me._addon
       End Get
    End Property
 
@@ -227,41 +227,41 @@ Friend Class AddonColumns
          ' DateDiff by day counts calendar-day boundaries, so a file written late yesterday
          ' already counts as 1 day old.
          daysSinceLastMod = DateDiff(DateInterval.Day, lastMod, Date.Now)
-         ' tagVal keeps the unscaled day count, so the colour thresholds and the tag use the real
+         ' totalDays keeps the unscaled day count, so the colour thresholds and the tag use the real
          ' age even after the shown amount becomes months or weeks.
-         Dim tagVal As Long = daysSinceLastMod
-         Dim vstring As Object = AddonHelper.LocalStrings("infocolumns.lastmod.days")
+         Dim totalDays As Long = daysSinceLastMod
+         Dim unitText As Object = AddonHelper.LocalStrings("infocolumns.lastmod.days")
          ' lastMod stays Nothing when no file was counted, for example in an empty folder or one
          ' whose files all sit under libs\. The age is then unknown: the amount is -1 so only the
          ' text shows, and the 999 total makes the cell orange.
          If lastMod = Nothing Then
-            vstring = AddonHelper.LocalStrings("infocolumns.lastmod.unknown")
+            unitText = AddonHelper.LocalStrings("infocolumns.lastmod.unknown")
             daysSinceLastMod = -1
-            tagVal = 999
+            totalDays = 999
          ElseIf daysSinceLastMod >= 365 Then
-            vstring = AddonHelper.LocalStrings("infocolumns.lastmod.oneyearorolder")
+            unitText = AddonHelper.LocalStrings("infocolumns.lastmod.oneyearorolder")
             ' An amount of -1 makes ToString show only the unit text with no number, while
             ' TotalDays still holds the real age.
             daysSinceLastMod = -1
          ElseIf daysSinceLastMod >= 30 Then
-            vstring = AddonHelper.LocalStrings("infocolumns.lastmod.months")
+            unitText = AddonHelper.LocalStrings("infocolumns.lastmod.months")
             ' The Double quotient is stored in a Long, which rounds half to even: 45 days gives
             ' 1.5 and shows 2 months, while 75 days gives 2.5 and also shows 2 months.
             daysSinceLastMod = daysSinceLastMod / 30.0
          ElseIf daysSinceLastMod >= 7 Then
-            vstring = AddonHelper.LocalStrings("infocolumns.lastmod.weeks")
+            unitText = AddonHelper.LocalStrings("infocolumns.lastmod.weeks")
             ' The same rounding applies to weeks: 10 days gives 1.43 and shows 1 week, and 11 days
             ' gives 1.57 and shows 2 weeks. Ages under 7 days keep the day count and the days
             ' unit.
             daysSinceLastMod = daysSinceLastMod / 7.0
          End If
 
-         Dim erg As LastModInfo
-         erg.Amount = daysSinceLastMod
-         erg.TotalDays = tagVal
-         erg.Unit = vstring
-         Me._cachedInfo = erg
-         Return erg
+         Dim info As LastModInfo
+         info.Amount = daysSinceLastMod
+         info.TotalDays = totalDays
+         info.Unit = unitText
+         Me._cachedInfo = info
+         Return info
       End Function
 
       Public Overrides Function GetTag() As Object
@@ -284,20 +284,20 @@ Friend Class AddonColumns
       End Function
 
       Public Overrides Function GetBackColor() As System.Drawing.Color
-         Dim reqDeps As LibBasedKind = GetLibBasedKind(Addon)
+         Dim depKind As LibBasedKind = GetLibBasedKind(Addon)
 
          ' Red flags are not used here. Orange means the add-on has no framework flag of its own
          ' and no usable first dependency. Yellow means it relies on a self package, a LibOnly
          ' kind or a Dependent kind. GreenYellow means it is shipped inside an Ace2, Ace3 or Rock
          ' package. Any own flag gives the default colour.
          If Addon("isace2") = False And Addon("isace3") = False And Addon("isrock") = False _
-          And reqDeps = LibBasedKind.NoneKind Then
+          And depKind = LibBasedKind.NoneKind Then
             Return Drawing.Color.Orange
          ElseIf Addon("isace2") = False And Addon("isace3") = False And Addon("isrock") = False _
-          And reqDeps <> LibBasedKind.Ace2Package And reqDeps <> LibBasedKind.RockPackage And reqDeps <> LibBasedKind.Ace3Package Then
+          And depKind <> LibBasedKind.Ace2Package And depKind <> LibBasedKind.RockPackage And depKind <> LibBasedKind.Ace3Package Then
             Return Drawing.Color.Yellow
          ElseIf Addon("isace2") = False And Addon("isace3") = False And Addon("isrock") = False _
-          And (reqDeps = LibBasedKind.Ace2Package Or reqDeps = LibBasedKind.RockPackage Or reqDeps = LibBasedKind.Ace3Package) Then
+          And (depKind = LibBasedKind.Ace2Package Or depKind = LibBasedKind.RockPackage Or depKind = LibBasedKind.Ace3Package) Then
             Return Drawing.Color.GreenYellow
          Else
             Return MyBase.GetBackColor
@@ -309,7 +309,7 @@ Friend Class AddonColumns
       ''' library marker is left out.
       ''' </summary>
       Friend Shared Function BuildLibBasedText(ByVal addonInfo As SortedList, Optional verbose As Boolean = False) As String
-         Dim f As String = AddonHelper.LocalStrings("None")
+         Dim libText As String = AddonHelper.LocalStrings("None")
          Dim packTxt As Object = " [P]"
          If verbose Then packTxt = " " & AddonHelper.LocalStrings("infocolumns.libbased.ispackage")
          Dim packA2 As Object = " [PA2]"
@@ -320,54 +320,54 @@ Friend Class AddonColumns
             packA3 = " " & AddonHelper.LocalStrings("infocolumns.libbased.ispackage.other.ace3")
             packRock = " " & AddonHelper.LocalStrings("infocolumns.libbased.ispackage.other.rock")
          End If
-         Dim reqDeps As LibBasedKind = GetLibBasedKind(addonInfo)
+         Dim depKind As LibBasedKind = GetLibBasedKind(addonInfo)
 
          If addonInfo("isace2") = True And addonInfo("isrock") = True Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace2") & " / " & AddonHelper.LocalStrings("infocolumns.libbased.librock")
-            If reqDeps = LibBasedKind.Ace2Package Or reqDeps = LibBasedKind.RockPackage Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace2") & " / " & AddonHelper.LocalStrings("infocolumns.libbased.librock")
+            If depKind = LibBasedKind.Ace2Package Or depKind = LibBasedKind.RockPackage Then
                ' [P] is added when the package belongs to the add-on's own framework. [PA2], [PA3]
                ' or [PR] name a package from a different framework.
-               f &= packTxt
+               libText &= packTxt
             End If
          ElseIf addonInfo("isace2") = True Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace2")
-            If reqDeps = LibBasedKind.Ace2Package Then
-               f &= packTxt
-            ElseIf reqDeps = LibBasedKind.RockPackage Then
-               f &= packRock
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace2")
+            If depKind = LibBasedKind.Ace2Package Then
+               libText &= packTxt
+            ElseIf depKind = LibBasedKind.RockPackage Then
+               libText &= packRock
             End If
          ElseIf addonInfo("isace3") = True Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace3")
-            If reqDeps = LibBasedKind.Ace3Package Then
-               f &= packTxt
-            ElseIf reqDeps = LibBasedKind.RockPackage Then
-               f &= packRock
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace3")
+            If depKind = LibBasedKind.Ace3Package Then
+               libText &= packTxt
+            ElseIf depKind = LibBasedKind.RockPackage Then
+               libText &= packRock
             End If
          ElseIf addonInfo("isrock") = True Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.librock")
-            If reqDeps = LibBasedKind.RockPackage Then
-               f &= packTxt
-            ElseIf reqDeps = LibBasedKind.Ace2Package Then
-               f &= packA2
-            ElseIf reqDeps = LibBasedKind.Ace3Package Then
-               f &= packA3
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.librock")
+            If depKind = LibBasedKind.RockPackage Then
+               libText &= packTxt
+            ElseIf depKind = LibBasedKind.Ace2Package Then
+               libText &= packA2
+            ElseIf depKind = LibBasedKind.Ace3Package Then
+               libText &= packA3
             End If
-         ElseIf reqDeps = LibBasedKind.Ace2Package Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace2") & "?" & packTxt
-         ElseIf reqDeps = LibBasedKind.Ace2Dependent Or reqDeps = LibBasedKind.Ace2LibOnly Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace2") & "?"
-         ElseIf reqDeps = LibBasedKind.Ace3Package Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace3") & "?" & packTxt
-         ElseIf reqDeps = LibBasedKind.Ace3Dependent Or reqDeps = LibBasedKind.Ace3LibOnly Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.ace3") & "?"
-         ElseIf reqDeps = LibBasedKind.RockPackage Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.rock") & "?" & packTxt
-         ElseIf reqDeps = LibBasedKind.RockDependent Or reqDeps = LibBasedKind.RockLibOnly Then
-            f = AddonHelper.LocalStrings("infocolumns.libbased.rock") & "?"
+         ElseIf depKind = LibBasedKind.Ace2Package Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace2") & "?" & packTxt
+         ElseIf depKind = LibBasedKind.Ace2Dependent Or depKind = LibBasedKind.Ace2LibOnly Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace2") & "?"
+         ElseIf depKind = LibBasedKind.Ace3Package Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace3") & "?" & packTxt
+         ElseIf depKind = LibBasedKind.Ace3Dependent Or depKind = LibBasedKind.Ace3LibOnly Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.ace3") & "?"
+         ElseIf depKind = LibBasedKind.RockPackage Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.rock") & "?" & packTxt
+         ElseIf depKind = LibBasedKind.RockDependent Or depKind = LibBasedKind.RockLibOnly Then
+            libText = AddonHelper.LocalStrings("infocolumns.libbased.rock") & "?"
          End If
 
-         If Not verbose And addonInfo("islibrary") = True Then f &= " [L]"
-         Return f
+         If Not verbose And addonInfo("islibrary") = True Then libText &= " [L]"
+         Return libText
       End Function
 
       Private Shared Function GetLibBasedKind(ByVal addonInfo As SortedList) As LibBasedKind

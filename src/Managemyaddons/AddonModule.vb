@@ -162,11 +162,11 @@ Module AddonModule
 
         'toc files are read line by line
         Dim folders() As String
-        Dim entrypoint_folder As String
+        Dim folderPath As String
         Dim folderName As Object
         Dim tocPath, line As String
         Dim otherInfos As SortedList
-        Dim flag_is_ace2, flag_is_ace3, flag_is_rock, namelist_islibrary As Boolean
+        Dim isAce2, isAce3, isRock, isLibraryCategory As Boolean
         Dim addonInfo As SortedList
         Dim checkText As String
         Dim displayName As String
@@ -175,13 +175,13 @@ Module AddonModule
 
         With MainForm.AddonList
             folders = IO.Directory.GetDirectories(WowInstallPath & "Interface\AddOns")
-            For Each entrypoint_folder In folders
+            For Each folderPath In folders
                 ' The folder name is the last part of the path, for example
                 ' "...\AddOns\Foo" gives "Foo".
-                folderName = IO.Path.GetFileName(entrypoint_folder)
+                folderName = IO.Path.GetFileName(folderPath)
 
                 'the toc file is named like its folder: ADDONDIR\ADDONDIR.toc
-                tocPath = entrypoint_folder & "\" & folderName & ".toc"
+                tocPath = folderPath & "\" & folderName & ".toc"
                 If Not IO.File.Exists(tocPath) Then
                     'no toc file there -> next folder
                     Continue For
@@ -189,11 +189,11 @@ Module AddonModule
 
                 addonInfo = New SortedList
                 otherInfos = New SortedList
-                flag_is_ace2 = False
-                flag_is_rock = False
+                isAce2 = False
+                isRock = False
                 checkText = ""
-                namelist_islibrary = False 'category library
-                flag_is_ace3 = False
+                isLibraryCategory = False 'category library
+                isAce3 = False
 
                 'deal with possible UTF-8 file encoding!
                 Using reader As New System.IO.StreamReader(tocPath, System.Text.Encoding.UTF8)
@@ -294,7 +294,7 @@ Module AddonModule
                                         End If
 
                                         If key.ToLower = "x-category" And value.Trim.ToLower = "library" Then
-                                            namelist_islibrary = True
+                                            isLibraryCategory = True
                                         End If
                                     End If
                             End Select
@@ -302,22 +302,22 @@ Module AddonModule
                             If key.ToLower = "x-embeds" Then
                                 checkText = ", " & value.ToLower & ", "
                                 If checkText.Contains(", ace2, ") Then
-                                    flag_is_ace2 = True
+                                    isAce2 = True
                                 End If
                                 If checkText.Contains(", ace3, ") Then
-                                    flag_is_ace3 = True
+                                    isAce3 = True
                                 End If
                                 If checkText.Contains(", librock") Then
-                                    flag_is_rock = True
+                                    isRock = True
                                 End If
                             End If
 
                         ElseIf line.Trim.ToLower.StartsWith("libs\aceoo-2") Or line.Trim.ToLower.StartsWith("libs\aceaddon-2") Then
-                            flag_is_ace2 = True
+                            isAce2 = True
                         ElseIf line.Trim.ToLower.StartsWith("libs\aceaddon-3") Then
-                            flag_is_ace3 = True
+                            isAce3 = True
                         ElseIf line.Trim.ToLower.StartsWith("libs\librock-") Then
-                            flag_is_rock = True
+                            isRock = True
                         End If
                     End While
                     'Close the Files after reading the "EOF"
@@ -336,25 +336,25 @@ Module AddonModule
                     ' not match. Names starting with "librock-" match as a prefix.
                     checkText = ", " & addonInfo.Item("requireddeps").ToString.ToLower & ", "
                     If checkText.Contains(", ace2, ") Then
-                        flag_is_ace2 = True
+                        isAce2 = True
                     End If
                     If checkText.Contains(", ace3, ") Then
-                        flag_is_ace3 = True
+                        isAce3 = True
                     End If
                     If checkText.Contains(", librock-") Then
-                        flag_is_rock = True
+                        isRock = True
                     End If
                 End If
                 If addonInfo.ContainsKey("optionaldeps") Then
                     checkText = ", " & addonInfo.Item("optionaldeps").ToString.ToLower & ", "
                     If checkText.Contains(", ace2, ") Then
-                        flag_is_ace2 = True
+                        isAce2 = True
                     End If
                     If checkText.Contains(", ace3, ") Then
-                        flag_is_ace3 = True
+                        isAce3 = True
                     End If
                     If checkText.Contains(", librock-") Then
-                        flag_is_rock = True
+                        isRock = True
                     End If
                 End If
 
@@ -362,37 +362,37 @@ Module AddonModule
                 If Not (addonInfo.ContainsKey("title") AndAlso addonInfo.Item("title").ToString.Contains("-Ace2-")) Then
                     If addonInfo.ContainsKey("origtitle") Then
                         If addonInfo.Item("origtitle").ToString.Contains("-Ace2-") Then
-                            flag_is_ace2 = True
+                            isAce2 = True
                         End If
                     End If
                 Else
-                    flag_is_ace2 = True
+                    isAce2 = True
                 End If
 
                 'the libraries themselves
                 If addonInfo.Item("folder").ToString.ToLower.StartsWith("librock") Then
-                    flag_is_rock = True
+                    isRock = True
                 ElseIf addonInfo.Item("folder").ToString.ToLower = "ace2" Then
-                    flag_is_ace2 = True
+                    isAce2 = True
                 ElseIf addonInfo.Item("folder").ToString.ToLower = "ace3" Then
-                    flag_is_ace3 = True
+                    isAce3 = True
                 End If
-                addonInfo.Add("isace2", flag_is_ace2)
-                addonInfo.Add("isace3", flag_is_ace3)
-                addonInfo.Add("isrock", flag_is_rock)
+                addonInfo.Add("isace2", isAce2)
+                addonInfo.Add("isace3", isAce3)
+                addonInfo.Add("isrock", isRock)
 
                 ' An addon counts as a library if its lower case, trimmed folder name is in
                 ' AddonHelper.LibraryNames, or if its toc says "X-Category: Library".
-                If AddonHelper.LibraryNames.Contains(folderName.ToString.ToLower.Trim) Or namelist_islibrary = True Then
+                If AddonHelper.LibraryNames.Contains(folderName.ToString.ToLower.Trim) Or isLibraryCategory = True Then
                     addonInfo.Add("islibrary", True)
                 Else
                     addonInfo.Add("islibrary", False)
                 End If
 
                 'filelist.wau lists the files of the package
-                If IO.File.Exists(entrypoint_folder & "\filelist.wau") Then
+                If IO.File.Exists(folderPath & "\filelist.wau") Then
                     addonInfo.Add("packagecontent", "")
-                    Using reader As New System.IO.StreamReader(entrypoint_folder & "\filelist.wau", System.Text.Encoding.UTF8)
+                    Using reader As New System.IO.StreamReader(folderPath & "\filelist.wau", System.Text.Encoding.UTF8)
                         While reader.Peek >= 0
                             line = reader.ReadLine.Trim
                             If line <> "" Then
@@ -574,7 +574,7 @@ Module AddonModule
 
             If showItem = True Then
                 ' Set the addon first, so the column values below are read for this addon.
-                ColumnData.AddonList = addon
+                ColumnData.Addon = addon
                 cellInfo = ColumnData.Columns(MainForm.AddonList.Columns(0).Name)
                 Dim listItem As ListViewItem = MainForm.AddonList.Items.Add(addon.Item("folder"), cellInfo.ToString, 0)
                 Try
@@ -909,16 +909,16 @@ Module AddonModule
     ''' </summary>
     Public Sub CheckVersionReminder()
         Dim lastVersion As String
-        Dim last_remind_datum As Date
+        Dim lastRemindDate As Date
 
         lastVersion = GetSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemindVersion", "")
         ' With nothing stored, the date is now, which gives zero months.
-        last_remind_datum = GetSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemind", DateAndTime.Now.ToString)
+        lastRemindDate = GetSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemind", DateAndTime.Now.ToString)
         ' A different stored version resets the date, so the months count from the first start
         ' with this version.
         If lastVersion <> AddonHelper.ProgramVersion Then
             'RESET INVALID VERSION STRING
-            last_remind_datum = Now
+            lastRemindDate = Now
             SaveSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemindVersion", AddonHelper.ProgramVersion)
             SaveSetting(My.Application.Info.AssemblyName, "Other", "LastVersionRemind", DateAndTime.Now.ToString)
         End If
@@ -926,7 +926,7 @@ Module AddonModule
         Dim monthsSince As Long
         ' DateDiff counts month boundaries crossed. For example, the last day of one month to
         ' the first day four months later gives 4, although barely three months passed.
-        monthsSince = DateAndTime.DateDiff(DateInterval.Month, last_remind_datum, DateAndTime.Now)
+        monthsSince = DateAndTime.DateDiff(DateInterval.Month, lastRemindDate, DateAndTime.Now)
         If monthsSince >= 4 Then 'only remind after four months
             Dim answer As MsgBoxResult
             answer = MsgBox(String.Format(AddonHelper.LocalStrings("main.messages.versioncheck"), monthsSince.ToString, AddonHelper.ProgramVersion), MsgBoxStyle.YesNoCancel)

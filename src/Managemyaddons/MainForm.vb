@@ -138,7 +138,7 @@ Partial Class MainForm
     Private Sub AddonList_CellMouseDown(ByVal cell As CellListView.CellInfo2, ByVal isClickable As Boolean) Handles AddonList.CellMouseDown
         If isClickable = True Then
             ' The selected add-on is set before the column's click action runs.
-            ColumnData.AddonList = AddonsByFolder(cell.Row.Name)
+            ColumnData.Addon = AddonsByFolder(cell.Row.Name)
             Dim info As MAVPluginBase.clsAddonInfoBase = ColumnData.Columns(cell.ColumnName)
             info.DoOnclickAction()
         Else
