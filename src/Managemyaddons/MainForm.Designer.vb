@@ -26,7 +26,7 @@ Partial Class MainForm
         Me.SplitMain = New System.Windows.Forms.SplitContainer
         Me.LeftLayout = New System.Windows.Forms.TableLayoutPanel
         Me.AddonList = New Manage_my_addons.CellListView
-        Me.ToggleImages = New System.Windows.Forms.ImageList(Me.components)
+        Me.SortImages = New System.Windows.Forms.ImageList(Me.components)
         Me.CharSelectGroup = New System.Windows.Forms.GroupBox
         Me.HideIfGlobalCheck = New System.Windows.Forms.CheckBox
         Me.ShowButton = New System.Windows.Forms.Button
@@ -99,7 +99,7 @@ Partial Class MainForm
         Me.AddonList.ClickableCells = CellSet1
         Me.AddonList.RowStripe = Manage_my_addons.CellListView.StripeMode.Even
         Me.AddonList.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.AddonList.SortImages = Me.ToggleImages
+        Me.AddonList.SortImages = Me.SortImages
         Me.AddonList.Location = New System.Drawing.Point(6, 56)
         Me.AddonList.MultiSelect = False
         Me.AddonList.Name = "lvAddons"
@@ -109,12 +109,12 @@ Partial Class MainForm
         Me.AddonList.UseCompatibleStateImageBehavior = False
         Me.AddonList.View = System.Windows.Forms.View.Details
         '
-        'ToggleImages
+        'SortImages
         '
-        Me.ToggleImages.ImageStream = CType(resources.GetObject("ilUpDown.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.ToggleImages.TransparentColor = System.Drawing.Color.White
-        Me.ToggleImages.Images.SetKeyName(0, "up.bmp")
-        Me.ToggleImages.Images.SetKeyName(1, "down.bmp")
+        Me.SortImages.ImageStream = CType(resources.GetObject("ilUpDown.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.SortImages.TransparentColor = System.Drawing.Color.White
+        Me.SortImages.Images.SetKeyName(0, "up.bmp")
+        Me.SortImages.Images.SetKeyName(1, "down.bmp")
         '
         'CharSelectGroup
         '
@@ -333,6 +333,6 @@ Partial Class MainForm
     Friend WithEvents HideIfGlobalCheck As System.Windows.Forms.CheckBox
     Friend WithEvents AddonWatcher As System.IO.FileSystemWatcher
     Friend WithEvents InfoBox As Manage_my_addons.AddonInfoBox
-    Friend WithEvents ToggleImages As System.Windows.Forms.ImageList
+    Friend WithEvents SortImages As System.Windows.Forms.ImageList
 
 End Class
