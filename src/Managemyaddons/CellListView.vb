@@ -4,7 +4,7 @@ Partial Friend Class CellListView
     Public SortColumn As Integer = -1
     Public SortAscending As Boolean = True
 
-    Public Structure CellInfo2
+    Public Structure CellInfo
         Dim RowIndex As Integer
         Dim ColumnIndex As Integer
         Dim RowName As String
@@ -140,7 +140,7 @@ Partial Friend Class CellListView
             End If
             Return found
         End Function
-        Public Function IsClickable(ByVal cell As CellInfo2, _
+        Public Function IsClickable(ByVal cell As CellInfo, _
         Optional ByVal mode As KeyMode = KeyMode.Auto) As Boolean
             ' And binds tighter than Or. ByName always matches by name. Auto matches by name only
             ' when both names are non-empty, and otherwise falls back to indexes, as ByIndex does.
@@ -191,10 +191,10 @@ Partial Friend Class CellListView
         End Set
     End Property
 
-    Public Event CellMouseDown(ByVal CellInfo As CellInfo2, ByVal ExtraClickable As Boolean)
-    Public Event CellEnter(ByVal CellInfo As CellInfo2, ByVal Clickable As Boolean)
-    Public Event CellLeave(ByVal CellInfo As CellInfo2, ByVal Clickable As Boolean)
-    Dim hoveredCell As CellInfo2 = Nothing
+    Public Event CellMouseDown(ByVal CellInfo As CellInfo, ByVal ExtraClickable As Boolean)
+    Public Event CellEnter(ByVal CellInfo As CellInfo, ByVal Clickable As Boolean)
+    Public Event CellLeave(ByVal CellInfo As CellInfo, ByVal Clickable As Boolean)
+    Dim hoveredCell As CellInfo = Nothing
 
     Public Sub SortByColumn(ByVal column As Integer, ByVal keepOrder As Boolean)
         Dim previousColumn As Integer = Me.SortColumn
@@ -225,13 +225,10 @@ Partial Friend Class CellListView
         ' also starts the sort.
         Me.ListViewItemSorter = New ColumnComparer(column, False, ascending, CType(Columns(column).Tag, Boolean))
 
-        Dim firstIndex As Integer =
-            0
         Dim index As Integer = 0
 
-        For index = firstIndex To Me.Columns.Count - 1
+        For index = 0 To Me.Columns.Count - 1
 
-            Dim header As ColumnHeader = Columns(index)
             If index = column Then
                 If ascending Then
                     ' Image 0 of SortImages marks ascending and image 1 marks descending. Every
@@ -244,7 +241,6 @@ Partial Friend Class CellListView
 
                 Me.SetColumnSortIcon(index, -1, False)
             End If
-            header = Nothing
         Next
         ' Stripes are applied again after sorting because rows have moved.
         Me.ApplyStripes()
@@ -316,9 +312,9 @@ Partial Friend Class CellListView
 
     Private Sub SetColumnSortIcon(ByVal column As Integer, _
     ByVal imageIndex As Integer, ByVal showImage As Boolean)
-        Dim headerHandle As IntPtr = NativeMethods.SendMessage(Me.Handle, 4127, 0, 0)
-        Dim columnInfo As NativeMethods.NativeWindowInfo
-        Dim result As IntPtr = NativeMethods.SendMessage(headerHandle, 4616, _
+        Dim headerHandle As IntPtr = NativeMethods.SendMessage(Me.Handle, NativeMethods.GetHeader, 0, 0)
+        Dim columnInfo As NativeMethods.NativeColumnInfo
+        NativeMethods.SendMessage(headerHandle, NativeMethods.HeaderSetImageList, _
         0, Me.SortImages.Handle)
         Dim rightAligned As Boolean
 
@@ -327,24 +323,24 @@ Partial Friend Class CellListView
         Else
             rightAligned = False
         End If
-        columnInfo.Count = 17
+        columnInfo.Mask = 17
         ' In Visual Basic, True is -1, so -(rightAligned) And 1 is 1 for a right-aligned column
         ' and 0 otherwise. Only that low bit depends on alignment.
-        columnInfo.Width = 16384 Or (-(rightAligned) And 1)
-        columnInfo.Style = imageIndex
-        columnInfo.X = 0
-        columnInfo.Height = 0
-        columnInfo.ExStyle = 0
-        columnInfo.Y = 0
-        columnInfo.Handle = 0
+        columnInfo.Format = NativeMethods.FormatString Or (-(rightAligned) And 1)
+        columnInfo.ImageIndex = imageIndex
+        columnInfo.TextMax = 0
+        columnInfo.Width = 0
+        columnInfo.Order = 0
+        columnInfo.SubItem = 0
+        columnInfo.Text = 0
         If showImage Then
-            columnInfo.Width = columnInfo.Width Or 2048
+            columnInfo.Format = columnInfo.Format Or NativeMethods.FormatImage
         End If
-        result = NativeMethods.SendMessage(Me.Handle, 4122, column, columnInfo)
+        NativeMethods.SendMessage(Me.Handle, NativeMethods.SetColumn, column, columnInfo)
     End Sub
 
     Private Sub CellListView_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
-        Dim cell As CellInfo2 = Me.GetCellAt(e)
+        Dim cell As CellInfo = Me.GetCellAt(e)
 
         If cell.ColumnIndex >= 0 And cell.RowIndex >= 0 Then
             RaiseEvent CellMouseDown(cell, Me.ClickableCells.IsClickable(cell, CellSet.KeyMode.Auto))
@@ -367,7 +363,7 @@ Partial Friend Class CellListView
 
     Private Sub CellListView_MouseMove(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
-        Dim cell As CellInfo2 = Me.GetCellAt(e)
+        Dim cell As CellInfo = Me.GetCellAt(e)
 
         ' Equals compares every field, including the Row and SubItem references. CellLeave fires
         ' on any change, even when the pointer moves off empty space.
@@ -395,14 +391,14 @@ Partial Friend Class CellListView
         End Set
     End Property
 
-    Public Event CellHover(ByVal CellInfo As CellInfo2, ByVal Clickable As Boolean)
+    Public Event CellHover(ByVal CellInfo As CellInfo, ByVal Clickable As Boolean)
 
     Private Function GetCellAt(ByVal e As System.Windows.Forms.MouseEventArgs) As Object
 
         ' Probing at x = 10 finds the row from the vertical position alone, so a row is found
         ' wherever the pointer is across it. GetSubItemAt then uses the real X.
         Dim item As ListViewItem = Me.GetItemAt(10, e.Y)
-        Dim info As CellInfo2 = Nothing
+        Dim info As CellInfo = Nothing
 
         If Not IsNothing(item) Then
             Dim subItem As ListViewItem.ListViewSubItem = _

@@ -135,7 +135,7 @@ Partial Class MainForm
         End If
         CheckVersionReminder()
     End Sub
-    Private Sub AddonList_CellMouseDown(ByVal cell As CellListView.CellInfo2, ByVal isClickable As Boolean) Handles AddonList.CellMouseDown
+    Private Sub AddonList_CellMouseDown(ByVal cell As CellListView.CellInfo, ByVal isClickable As Boolean) Handles AddonList.CellMouseDown
         If isClickable = True Then
             ' The selected add-on is set before the column's click action runs.
             ColumnData.Addon = AddonsByFolder(cell.Row.Name)
@@ -146,7 +146,7 @@ Partial Class MainForm
             cell.Row.Focused = True
         End If
     End Sub
-    Private Sub AddonList_CellLeave(ByVal cell As CellListView.CellInfo2, ByVal isClickable As Boolean) Handles AddonList.CellLeave
+    Private Sub AddonList_CellLeave(ByVal cell As CellListView.CellInfo, ByVal isClickable As Boolean) Handles AddonList.CellLeave
         If isClickable = True Then
             With cell.SubItem
                 .ForeColor = SystemColors.ControlText
@@ -156,7 +156,7 @@ Partial Class MainForm
             End With
         End If
     End Sub
-    Private Sub AddonList_CellEnter(ByVal cell As CellListView.CellInfo2, ByVal isClickable As Boolean) Handles AddonList.CellEnter
+    Private Sub AddonList_CellEnter(ByVal cell As CellListView.CellInfo, ByVal isClickable As Boolean) Handles AddonList.CellEnter
         If isClickable = True Then
             With cell.SubItem
                 .ForeColor = Color.Blue

@@ -24,8 +24,8 @@ Module NativeMethods
     Friend Const InsertColumn As Integer = &H10A0
     Friend Const GetItemText As Integer = &H1006
     Friend Const GetHeaderItem As Integer = &H108C
-    Friend Const SetItemText As Integer = &H101F
-    Friend Const GetItemRect As Integer = &H101A
+    Friend Const GetHeader As Integer = &H101F
+    Friend Const SetColumn As Integer = &H101A
     Friend Const SetItemImage As Integer = &H1036
     Friend Const WmPaint As Integer = 15
     Friend Const WmNotify As Integer = 78
@@ -47,12 +47,12 @@ Module NativeMethods
     Friend Const FlagDouble As Integer = 2
     Friend Const FlagSixteen As Integer = 16
     Friend Const ZeroCode As Integer = 0
-    Friend Const ExFlags As Integer = 4616
+    Friend Const HeaderSetImageList As Integer = 4616
     Friend Const OneValue As Integer = 1
     Friend Const SixteenValue As Integer = 16
-    Friend Const WideFlag As Integer = 2048
+    Friend Const FormatImage As Integer = 2048
     Friend Const LargeFlag As Integer = 4096
-    Friend Const HugeFlag As Integer = 16384
+    Friend Const FormatString As Integer = 16384
     Friend Const HugeFlagAlt As Integer = 16384
     Friend Const ZeroState As Integer = 0
     Friend Const OneState As Integer = 1
@@ -71,7 +71,7 @@ Module NativeMethods
 
     Friend Declare Auto Function SendMessage Lib "User32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As IntPtr
 
-    Friend Declare Auto Function SendMessage Lib "User32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByRef lParam As NativeWindowInfo) As IntPtr
+    Friend Declare Auto Function SendMessage Lib "User32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByRef lParam As NativeColumnInfo) As IntPtr
 
     ''' <summary>
     ''' These two overloads return Boolean, so any nonzero result reads as True.
@@ -102,15 +102,15 @@ Module NativeMethods
     End Structure
 
     ''' <summary>
-    ''' With Pack:=8, Handle follows the three Integers (12 bytes). It sits at offset 16 on 64-bit
+    ''' With Pack:=8, Text follows the three Integers (12 bytes). It sits at offset 16 on 64-bit
     ''' after 4 bytes of padding, and at offset 12 on 32-bit.
     ''' </summary>
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto, Pack:=8)> _
-    Friend Structure NativeWindowInfo
-        Public Count, Width, Height As Integer
-        Public Handle As IntPtr
-        Public X, Y As Integer
-        Public Style, ExStyle As Integer
+    Friend Structure NativeColumnInfo
+        Public Mask, Format, Width As Integer
+        Public Text As IntPtr
+        Public TextMax, SubItem As Integer
+        Public ImageIndex, Order As Integer
     End Structure
 
 #End Region

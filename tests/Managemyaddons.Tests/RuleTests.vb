@@ -65,10 +65,10 @@ Public Class RuleTests
         Dim cells As New CellListView.CellSet
         cells.AddNamedCell("Folder")
         cells.AddCell(2, 3)
-        Dim named As New CellListView.CellInfo2 With {.ColumnName = "Folder", .RowName = "Atlas", .ColumnIndex = 1, .RowIndex = 7}
+        Dim named As New CellListView.CellInfo With {.ColumnName = "Folder", .RowName = "Atlas", .ColumnIndex = 1, .RowIndex = 7}
         Assert.True(cells.IsClickable(named))
         Assert.False(cells.IsClickable(named, CellListView.CellSet.KeyMode.ByIndex))
-        Dim indexed As New CellListView.CellInfo2 With {.ColumnName = "Interface", .RowName = "Atlas", .ColumnIndex = 2, .RowIndex = 3}
+        Dim indexed As New CellListView.CellInfo With {.ColumnName = "Interface", .RowName = "Atlas", .ColumnIndex = 2, .RowIndex = 3}
         Assert.False(cells.IsClickable(indexed))
         Assert.True(cells.IsClickable(indexed, CellListView.CellSet.KeyMode.ByIndex))
         indexed.RowName = ""
@@ -78,7 +78,7 @@ Public Class RuleTests
         Assert.True(cells.IsClickable(named, CellListView.CellSet.KeyMode.ByName))
         cells.AddRow(7)
         Assert.True(cells.IsClickable(named))
-        Assert.False(cells.IsClickable(New CellListView.CellInfo2 With {.ColumnIndex = 7, .RowIndex = 1}))
+        Assert.False(cells.IsClickable(New CellListView.CellInfo With {.ColumnIndex = 7, .RowIndex = 1}))
     End Sub
 
     <Fact>
