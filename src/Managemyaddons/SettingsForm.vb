@@ -37,15 +37,15 @@ Partial Friend Class SettingsForm
     '
     'Open a FolderBrowserDialog to ask for the installation directory
     '
-    Private Sub cmdSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectFolderButton.Click
-        Dim SelPath As String = AddonHelper.BrowseForWowFolder(FolderBrowser)
+    Private Sub SelectFolderButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectFolderButton.Click
+        Dim selectedPath As String = AddonHelper.BrowseForWowFolder(FolderBrowser)
 
-        If SelPath <> "" Then WowPathTextBox.Text = SelPath
+        If selectedPath <> "" Then WowPathTextBox.Text = selectedPath
     End Sub
     '
     'Save the defined settings if OK is clicked
     '
-    Private Sub cmdAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         ' The mask "00000" needs all five digits, so "4030" fails here and the message reports 5.
         If InterfaceTextBox.MaskCompleted = False Then
             MsgBox(String.Format(AddonHelper.LocalStrings.Item("settings.messages.wronginterfacenum"), InterfaceTextBox.Mask.Length), MsgBoxStyle.Critical)
@@ -64,10 +64,10 @@ Partial Friend Class SettingsForm
             Exit Sub
         End If
 
-        Dim SelLng As String = AddonHelper.LanguageFiles.Item(LanguageComboBox.SelectedItem.ToString).Item("file")
-        Dim Resetted As Boolean = False
-        Dim IFChanged As Boolean = False
-        SaveSetting(My.Application.Info.AssemblyName, "Settings", "Language", SelLng)
+        Dim selectedLanguageFile As String = AddonHelper.LanguageFiles.Item(LanguageComboBox.SelectedItem.ToString).Item("file")
+        Dim needsReload As Boolean = False
+        Dim needsRestart As Boolean = False
+        SaveSetting(My.Application.Info.AssemblyName, "Settings", "Language", selectedLanguageFile)
         SaveSetting(My.Application.Info.AssemblyName, "Settings", "WowPath", WowPathTextBox.Text)
         SaveSetting(My.Application.Info.AssemblyName, "Settings", "HideLibs", HideLibsCheckBox.Checked.ToString)
         SaveSetting(My.Application.Info.AssemblyName, "Settings", "HideExtInfos", HideExtInfosCheckBox.Checked.ToString)
@@ -75,21 +75,21 @@ Partial Friend Class SettingsForm
         If ResetAccountCheckBox.Enabled And ResetAccountCheckBox.Checked Then
             DeleteSetting(My.Application.Info.AssemblyName, "Settings", "UseAccount")
             AddonModule.AccountPath = ""
-            Resetted = True
+            needsReload = True
         End If
         ' These comparisons must run before the new values are stored, because CurrentInterface is
         ' overwritten below.
-        If AddonModule.HideLibraries <> HideLibsCheckBox.Checked Then Resetted = True
-        If AddonHelper.CurrentInterface <> Convert.ToInt32(InterfaceTextBox.Text) Then Resetted = True
+        If AddonModule.HideLibraries <> HideLibsCheckBox.Checked Then needsReload = True
+        If AddonHelper.CurrentInterface <> Convert.ToInt32(InterfaceTextBox.Text) Then needsReload = True
         ' A trailing backslash does not count as a change. Stored "C:\WoW\" against typed "C:\WoW"
         ' is equal here.
-        If AddonModule.LanguageFile <> SelLng Or ( _
+        If AddonModule.LanguageFile <> selectedLanguageFile Or ( _
         AddonModule.WowInstallPath <> WowPathTextBox.Text And AddonModule.WowInstallPath <> WowPathTextBox.Text & "\" _
-        ) Then IFChanged = True
+        ) Then needsRestart = True
         AddonHelper.CurrentInterface = Convert.ToInt32(InterfaceTextBox.Text)
         ' Cleared before closing so any later language change shows no restart notice.
         IsInitialized = False
-        If IFChanged Then
+        If needsRestart Then
             If MsgBox(AddonHelper.LocalStrings.Item("settings.messages.askforrestart"), vbQuestion + vbYesNo) = MsgBoxResult.Yes Then
                 System.Windows.Forms.Application.Restart()
             End If
@@ -97,7 +97,7 @@ Partial Friend Class SettingsForm
 
         Me.Close()
 
-        If Resetted Then
+        If needsReload Then
             ' The add-on list reloads only after the dialog has closed.
             AddonModule.ReloadAll(False)
         End If
@@ -105,17 +105,17 @@ Partial Friend Class SettingsForm
     '
     'Notify the user if the program needs to be restarted when the language was changed
     '
-    Private Sub cboLang_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageComboBox.SelectedIndexChanged
+    Private Sub LanguageComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LanguageComboBox.SelectedIndexChanged
         If IsInitialized = True Then MsgBox(AddonHelper.LocalStrings.Item("settings.messages.havetorestart"), MsgBoxStyle.Exclamation)
     End Sub
 
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         IsInitialized = False
     End Sub
     '
     'The user should know that the initial popup at program start up indicates that no account is selected
     '
-    Private Sub chkResetAccSel_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetAccountCheckBox.CheckedChanged
+    Private Sub ResetAccountCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetAccountCheckBox.CheckedChanged
         ' Runs on both checking and unchecking the box.
         MsgBox(AddonHelper.LocalStrings.Item("settings.messages.resetaccountselect"), MsgBoxStyle.Information)
     End Sub
