@@ -22,9 +22,9 @@ Friend Class AddonInfoBox
 
     Private Sub InfoBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         Dim myPos As Integer = Me.GetCharIndexFromPosition(e.Location)
-        Dim myResultCS As Microsoft.VisualBasic.MsgBoxResult
+        Dim myCurseAnswer As Microsoft.VisualBasic.MsgBoxResult
         Dim myElement As Collection
-        Dim myCSFolder As String
+        Dim mySearchTerm As String
 
         ' Moving the caret is how the color under the mouse is read. As a side effect, every click
         ' moves the caret to that position.
@@ -44,14 +44,14 @@ Friend Class AddonInfoBox
                         Case "x-relsite-curse"
                             ' Retry searches by title, Ignore opens the details page by folder,
                             ' and Abort does nothing. DefaultButton3 makes Ignore the default.
-                            myResultCS = MsgBox(Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_warning"), MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Information Or MsgBoxStyle.DefaultButton3)
-                            If myResultCS = MsgBoxResult.Retry Then
+                            myCurseAnswer = MsgBox(Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_warning"), MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Information Or MsgBoxStyle.DefaultButton3)
+                            If myCurseAnswer = MsgBoxResult.Retry Then
                                 ' The search term is the title without color codes and without
                                 ' "-Ace2-".
-                                myCSFolder = Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.SelectedAddon("title"))
-                                myCSFolder = myCSFolder.Replace("-Ace2-", "")
-                                System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/search/?q=" + Uri.EscapeDataString(myCSFolder))
-                            ElseIf myResultCS = MsgBoxResult.Ignore Then
+                                mySearchTerm = Manage_my_addons.AddonHelper.StripColorCodes(Manage_my_addons.AddonModule.SelectedAddon("title"))
+                                mySearchTerm = mySearchTerm.Replace("-Ace2-", "")
+                                System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/search/?q=" + Uri.EscapeDataString(mySearchTerm))
+                            ElseIf myCurseAnswer = MsgBoxResult.Ignore Then
                                 System.Diagnostics.Process.Start("http://wow-" + Manage_my_addons.AddonHelper.LocalStrings("main.addoninfos.links.cg_locale") + ".curse-gaming.com/files/details/" + myElement("Link") + "/" + Manage_my_addons.AddonModule.SelectedAddon("folder").ToString.ToLower())
                             End If
                         Case "x-relsite-ui.wow"
@@ -97,10 +97,10 @@ Friend Class AddonInfoBox
                         Case "/deleteaddon"
                             ' The folder goes to the Recycle Bin. AllDialogs lets the shell show
                             ' its own confirmation, and cancelling throws into the Catch below.
-                            Dim myDeleteRes As FileIO.RecycleOption = FileIO.RecycleOption.SendToRecycleBin
+                            Dim myRecycleOption As FileIO.RecycleOption = FileIO.RecycleOption.SendToRecycleBin
                             Dim myResult As Boolean = True
                             Try
-                                My.Computer.FileSystem.DeleteDirectory(Manage_my_addons.AddonModule.WowInstallPath & "Interface\AddOns\" & Manage_my_addons.AddonModule.SelectedAddon("folder"), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, myDeleteRes, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+                                My.Computer.FileSystem.DeleteDirectory(Manage_my_addons.AddonModule.WowInstallPath & "Interface\AddOns\" & Manage_my_addons.AddonModule.SelectedAddon("folder"), Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, myRecycleOption, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
                             Catch ex As Exception
                                 myResult = False
                             End Try
@@ -159,7 +159,7 @@ Friend Class AddonInfoBox
     Private Sub AppendDependencyList(ByVal source As Object, ByVal key As String, Optional ByVal isOptional As Boolean = False)
         Dim myPos As Integer
         Dim myDepListSplit As String()
-        Dim myDepFound As Boolean
+        Dim myIsBlizzard As Boolean
         Dim myDep As String
 
         ' An empty key means source is already the list string. Otherwise source is indexed by
@@ -182,17 +182,17 @@ Friend Class AddonInfoBox
             myPos += 1
             myDep = myDep.Trim
             If myDep <> "" Then
-                myDepFound = False
+                myIsBlizzard = False
                 ' The length check keeps Substring(0, 9) in range. A name that is exactly
                 ' "blizzard_" is not treated as prefixed.
                 If myDep.Length > 9 Then
                     If myDep.ToLower.Substring(0, 9) = "blizzard_" Then
-                        myDepFound = True
+                        myIsBlizzard = True
                     End If
                 End If
                 If AddonDisplayNames.Contains(myDep) Then
                     AppendLink(myDep, FontStyle.Bold)
-                ElseIf (isOptional Or myDepFound) Then
+                ElseIf (isOptional Or myIsBlizzard) Then
                     WriteText(myDep)
                 Else
                     WriteText(myDep, , Color.Red)
@@ -345,7 +345,7 @@ Friend Class AddonInfoBox
         Dim myURL3 As String = GetSetting(My.Application.Info.AssemblyName, "Notes", Manage_my_addons.AddonModule.SelectedAddon("folder") & ".URL3", "")
         ' Set when the personal notes section, with its own edit link, is shown. It suppresses the
         ' separate add-notes link at the bottom.
-        Dim myNSHR As Boolean = False
+        Dim myNotesShown As Boolean = False
         If (myNotes <> "") Or (myURL1 <> "") Or (myURL2 <> "") Or (myURL3 <> "") Then
             WriteText(ControlChars.CrLf & Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.persnotes") & " (", System.Drawing.FontStyle.Bold Or FontStyle.Underline)
             AppendLink(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.persnotes.edit"), FontStyle.Bold Or FontStyle.Underline, False, , , "/notes")
@@ -366,7 +366,7 @@ Friend Class AddonInfoBox
                 WriteText(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.persnotes.notes") & ": ", System.Drawing.FontStyle.Bold)
                 WriteText(myNotes & ControlChars.CrLf, , , , True)
             End If
-            myNSHR = True
+            myNotesShown = True
         End If
 
         ' The stored value must convert with CBool, for example "True" or "False". Any other text
@@ -484,7 +484,7 @@ Friend Class AddonInfoBox
         End If
         WriteText(ControlChars.CrLf)
 
-        If Not myNSHR Then
+        If Not myNotesShown Then
             WriteText(" ")
             AppendLink(Manage_my_addons.AddonHelper.LocalStrings.Item("main.addoninfos.addnotes"), FontStyle.Bold, False, Windows.Forms.HorizontalAlignment.Center, True, "/notes")
             WriteText(" ")
