@@ -128,22 +128,22 @@ Friend Class ColumnManager
         ' An empty list is refused. Saving none would leave no Column1 entry, and the next load
         ' would fall back to the defaults.
         If ArrayInfos.Count = 0 Then Throw New Exception("Internal error: No columns defined")
-        Dim intcountry As Integer
+        Dim intCounter As Integer
         Dim strResults As String
 
-        intcountry = 1
+        intCounter = 1
         ' Old entries are deleted first so that a shorter list leaves no stale ones. With five
         ' stored and three kept, Column4 and Column5 are removed. The scan stops at the first
         ' missing number.
-        strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intcountry.ToString, "")
+        strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intCounter.ToString, "")
         While strResults <> ""
-            DeleteSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intcountry.ToString)
-            intcountry += 1
-            strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intcountry.ToString, "")
+            DeleteSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intCounter.ToString)
+            intCounter += 1
+            strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intCounter.ToString, "")
         End While
-        For intcountry = 1 To ArrayInfos.Count
+        For intCounter = 1 To ArrayInfos.Count
             ' Numbering starts at 1, as the loader expects.
-            SaveSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intcountry.ToString, CStr(ArrayInfos(intcountry - 1)))
+            SaveSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intCounter.ToString, CStr(ArrayInfos(intCounter - 1)))
         Next
     End Sub
 
@@ -151,20 +151,20 @@ Friend Class ColumnManager
     ''' Loads the whole configuration from Registry
     ''' </summary>
     Public Sub LoadColumnSettings()
-        Dim intcountry As Integer
+        Dim intCounter As Integer
         Dim strResults As String
 
         Me.ClearColumns()
-        intcountry = 1
-        strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intcountry.ToString, "")
+        intCounter = 1
+        strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intCounter.ToString, "")
         While strResults <> ""
             ' Added without width or activation so that the values saved for each title are kept.
             AddColumn(strResults)
-            intcountry += 1
-            strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intcountry.ToString, "")
+            intCounter += 1
+            strResults = GetSetting(My.Application.Info.AssemblyName, "Columns", "Column" & intCounter.ToString, "")
         End While
         ' No Column1 entry means there is no saved layout.
-        If intcountry = 1 Then ResetDefaultColumns()
+        If intCounter = 1 Then ResetDefaultColumns()
     End Sub
 
     ''' <summary>

@@ -17,13 +17,13 @@ Friend Class PluginLoader
 
     Public Sub LoadPlugins()
         Dim strPluginName As String
-        Dim bytActivated As Boolean
+        Dim blnActivated As Boolean
         Dim fiPluginFile As System.IO.FileInfo
         Dim objActualPlugin As clsPlugin
         Dim strClass As String
         Dim strStatus As String
         Dim datLastwrite As DateTime
-        Dim blnDoquerty As Boolean
+        Dim blnDoQuery As Boolean
         dictPlugins = New Generic.Dictionary(Of String, clsPlugin)
 
         ' The list is rebuilt on every call. The file name without extension is the registry key
@@ -32,8 +32,8 @@ Friend Class PluginLoader
         For Each tempfile As String In IO.Directory.GetFiles(AddonModule.AppDirectory, "MAVPlugin_*.dll")
             fiPluginFile = New System.IO.FileInfo(tempfile)
             strPluginName = IO.Path.GetFileNameWithoutExtension(fiPluginFile.FullName)
-            blnDoquerty = False
-            bytActivated = False
+            blnDoQuery = False
+            blnActivated = False
             strStatus = GetSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "Status", "")
             datLastwrite = DateTime.MinValue
 
@@ -41,27 +41,27 @@ Friend Class PluginLoader
             ' is enabled, "0" or "False" disabled, and "-1" rejected.
             Select Case strStatus
                 Case ""
-                    blnDoquerty = True
+                    blnDoQuery = True
                     SaveSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "Status", "0")
                 Case "1", "True", "0", "False", "-1"
                     ' A file time that differs from the stored LastMod forces a new test. An
                     ' unreadable LastMod does not. Both are compared as stored, to the second.
                     If DateTime.TryParse(GetSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "LastMod", ""), datLastwrite) Then
                         If datLastwrite.ToString <> fiPluginFile.LastWriteTime.ToString Then
-                            blnDoquerty = True
+                            blnDoQuery = True
                         End If
                     End If
 
                     ' A rejected plug-in stays skipped until its file changes, and then starts
                     ' disabled.
-                    If strStatus = "-1" And blnDoquerty = False Then Continue For
-                    bytActivated = CType(strStatus, Boolean) And strStatus <> "-1"
+                    If strStatus = "-1" And blnDoQuery = False Then Continue For
+                    blnActivated = CType(strStatus, Boolean) And strStatus <> "-1"
             End Select
             ' Saved before the test, so a plug-in that fails it is not tested again until its file
             ' changes.
             SaveSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "LastMod", fiPluginFile.LastWriteTime.ToString)
             strClass = IO.Path.GetFileNameWithoutExtension(fiPluginFile.FullName) & ".ActualPlugin"
-            If blnDoquerty Then
+            If blnDoQuery Then
                 Try
                     Dim oh As System.Runtime.Remoting.ObjectHandle
                     oh = Activator.CreateInstanceFrom(fiPluginFile.FullName, strClass)
@@ -73,7 +73,7 @@ Friend Class PluginLoader
                         Continue For
                     Else
                         ' A passing plug-in keeps its enabled state, saved as "True" or "False".
-                        SaveSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "Status", bytActivated.ToString)
+                        SaveSetting(My.Application.Info.AssemblyName, "Plugins\" & strPluginName, "Status", blnActivated.ToString)
                     End If
                 Catch
                     ' Any failure to create, cast or test the class counts as rejection.
@@ -119,11 +119,11 @@ Friend Class PluginLoader
     End Sub
 
     Public Sub RegisterPluginColumns()
-        For Each probe As MAVPluginBase.clsPlugin In dictPlugins.Values
+        For Each plugin As MAVPluginBase.clsPlugin In dictPlugins.Values
             ' Only started plug-ins add columns. When two offer the same key, the one enumerated
             ' first keeps it.
-            If probe.Loaded Then
-                For Each kvp As Generic.KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In probe.ColumnInfos
+            If plugin.Loaded Then
+                For Each kvp As Generic.KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In plugin.ColumnInfos
                     If AddonModule.ColumnData.Columns.ContainsKey(kvp.Key) = False Then
                         AddonModule.ColumnData.Columns.Add(kvp.Key, kvp.Value)
                     End If
