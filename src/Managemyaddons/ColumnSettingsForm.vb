@@ -32,8 +32,8 @@ Friend Class ColumnSettingsForm
             Dim info As MAVPluginBase.clsAddonInfoBase
             For i As Integer = 0 To AddonModule.Layout.ColumnOrder.Count - 1
                 id = AddonModule.Layout.ColumnOrder.Item(i)
-                ' This lookup runs before the AddonsData check, so every id in ColumnOrder must
-                ' also be a key of Columns.
+                ' This lookup runs before the Columns check, so every id in ColumnOrder must
+                ' also be a key of ColumnMap.
                 col = AddonModule.Layout.ColumnMap(CStr(id))
                 If AddonModule.ColumnData.Columns.ContainsKey(CStr(id)) Then
                     info = AddonModule.ColumnData.Columns.Item(CStr(id))
@@ -42,7 +42,7 @@ Friend Class ColumnSettingsForm
             Next
         End With
 
-        ' Add-ons not yet in the layout are appended after the ordered ones, unchecked.
+        ' Columns not yet in the layout are appended after the ordered ones, unchecked.
         For Each pair As KeyValuePair(Of String, MAVPluginBase.clsAddonInfoBase) In AddonModule.ColumnData.Columns
             If (Not AddonModule.Layout.ColumnMap.ContainsKey(pair.Key)) Then
                 ColumnList.Items.Add(pair.Value.DisplayName)
@@ -72,7 +72,7 @@ Friend Class ColumnSettingsForm
         AddonModule.Layout.ClearColumns()
         With ColumnList
             For i As Integer = 0 To .Items.Count - 1
-                ' Entries are written in their on-screen order, between StartEdit and EndEdit.
+                ' Entries are written in their on-screen order, after ClearColumns.
                 ' Each display name is mapped back to its id.
                 AddonModule.Layout.AddColumnWithActivation(GetColumnID(.Items.Item(i).ToString), .GetItemChecked(i))
             Next
@@ -83,7 +83,7 @@ Friend Class ColumnSettingsForm
     End Sub
 
     ''' <summary>
-    ''' Linear search by display name. If two add-ons share a name, the first key found wins. A name
+    ''' Linear search by display name. If two columns share a name, the first key found wins. A name
     ''' with no match throws.
     ''' </summary>
     Private Function GetColumnID(ByVal column As String) As String
